@@ -298,15 +298,6 @@ Partial Public Class PAssessment_Assessment
         End Try
         Return blnSuccess
     End Function
-
-    ''' <summary>
-    ''' Doubles each single quote so a value can sit inside a quoted DataTable.Select literal. For
-    ''' example, A'B becomes A''B. Nothing yields an empty string.
-    ''' </summary>
-    Private Shared Function FilterLiteral(ByVal value As String) As String
-        If value Is Nothing Then Return String.Empty
-        Return value.Replace("'", "''")
-    End Function
 #End Region
 
 End Class
