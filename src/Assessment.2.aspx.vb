@@ -147,8 +147,8 @@ Partial Public Class PAssessment_Assessment
                     ' after the earlier steps, together with the assessment number.
                     dt_PreEst_Det = Pre_Est.GetPreAssDetaisl(txtPatientID.Value.Trim, lblAssessmentNo.InnerText.Trim)
                     If dt_PreEst_Det.Rows.Count > 0 Then
-                        lblPevEstimate.InnerText = FormatNumber(dt_PreEst_Det.Rows(0)("PAN_ESTAMOUNT").ToString.Trim, decimalCount)
-                        lblCollectedAdv.InnerText = FormatNumber(dt_PreEst_Det.Rows(0)("PAN_TOBEADVCOLLECTED").ToString.Trim, decimalCount)
+                        lblPevEstimate.InnerText = FormatNumber(dt_PreEst_Det.Rows(0)("PAN_ESTAMOUNT").ToString.Trim, decimalCount, , , TriState.False)
+                        lblCollectedAdv.InnerText = FormatNumber(dt_PreEst_Det.Rows(0)("PAN_TOBEADVCOLLECTED").ToString.Trim, decimalCount, , , TriState.False)
                     Else
                         lblPevEstimate.InnerText = "0.00"
                         lblCollectedAdv.InnerText = "0.00"

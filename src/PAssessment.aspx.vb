@@ -38,8 +38,8 @@ Partial Class PAssessment_Assessment
             tempPAn = New DataTable
             tempPAn = paBLL.GetPreAssDetaisl(txtPatientID.Value.Trim(), "")
             If tempPAn.Rows.Count > 0 Then
-                lblPevEstimate.InnerText = FormatNumber(tempPAn.Rows(0)("PAN_ESTAMOUNT").ToString.Trim(), decimalCount)
-                lblCollectedAdv.InnerText = FormatNumber(tempPAn.Rows(0)("PAN_TOBEADVCOLLECTED").ToString.Trim(), decimalCount)
+                lblPevEstimate.InnerText = FormatNumber(tempPAn.Rows(0)("PAN_ESTAMOUNT").ToString.Trim(), decimalCount, , , TriState.False)
+                lblCollectedAdv.InnerText = FormatNumber(tempPAn.Rows(0)("PAN_TOBEADVCOLLECTED").ToString.Trim(), decimalCount, , , TriState.False)
             Else
                 lblPevEstimate.InnerText = "0.00"
                 lblCollectedAdv.InnerText = "0.00"
@@ -273,12 +273,12 @@ Partial Class PAssessment_Assessment
 
     Private Function total() As Boolean
         Try
-            lblImplant.InnerText = FormatNumber(Val(txtCostImplants.Value.Trim), decimalCount)
-            lblDisposables.InnerText = FormatNumber(Val(txtDisposableCost.Value.Trim), decimalCount)
+            lblImplant.InnerText = FormatNumber(Val(txtCostImplants.Value.Trim), decimalCount, , , TriState.False)
+            lblDisposables.InnerText = FormatNumber(Val(txtDisposableCost.Value.Trim), decimalCount, , , TriState.False)
             '-----------------------RFC-7354-14/10/2015-----------------------------'
             lblTotal.InnerText = Val(lblImplant.InnerText.Trim) + Val(lblDisposables.InnerText.Trim) + Val(lblSurgery.InnerText.Trim) + Val(lblInvestigation.InnerText.Trim) + Val(lblRoom.InnerText.Trim) + Val(txtInvestigationCharges.Value.Trim) + Val(txtMedicationAndOtherCharges.Value.Trim)
             '----------------------------------------------------------------------'
-            lblTotal.InnerText = FormatNumber(Val(lblTotal.InnerText.Trim), decimalCount)
+            lblTotal.InnerText = FormatNumber(Val(lblTotal.InnerText.Trim), decimalCount, , , TriState.False)
             Return True
         Catch ex As Exception
             Return False

@@ -295,6 +295,9 @@ dwe:
                     asmtSurgery.TotalAmount = Val((dt.Rows(intRowCount)("TotalAmount")))
                     asmtSurgery.RoomCatCode = (dt.Rows(intRowCount)("SurRmCode"))
                     asmtSurgery.SurgenCode = (dt.Rows(intRowCount)("DoCode"))
+                    asmtSurgery.SurgeryBalenceAmount = Val((dt.Rows(intRowCount)("BalenceAmount")))
+                    asmtSurgery.TheatreCharge = Val((dt.Rows(intRowCount)("TheatAMount")))
+                    asmtSurgery.AnesthesiaCharge = Val((dt.Rows(intRowCount)("AnesthAmount")))
                     arrSurgery.Add(asmtSurgery)
                 Next
                 Assessmentdto.AssSurgeryDtoList = arrSurgery
