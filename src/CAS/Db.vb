@@ -28,11 +28,11 @@ Namespace Cylaza.Mediware.CAS.Core
         End Function
 
         Friend Shared Function Table(ByVal sql As String, ByVal ParamArray values() As Object) As DataTable
-            Using con As MySqlConnection = Open()
+            ' An adapter rather than DataTable.Load, which would take the joined tables' keys as the
+            ' result's key and merge rows that share it.
+            Using con As MySqlConnection = Open(), adapter As New MySqlDataAdapter(Command(con, Nothing, sql, values))
                 Dim dt As New DataTable
-                Using reader As MySqlDataReader = Command(con, Nothing, sql, values).ExecuteReader()
-                    dt.Load(reader)
-                End Using
+                adapter.Fill(dt)
                 Return dt
             End Using
         End Function

@@ -104,20 +104,21 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ''' <summary>
         ''' Anaesthesia rates in the room category for the scheme, taking the rate without a scheme
-        ''' where the scheme has none. PercentAmount is the rate's percentage of the surgery's AMT.
+        ''' where the scheme has none. PercentAmount is the rate's percentage of the surgery's AMT for the
+        ''' scheme, else without one.
         ''' </summary>
         Public Function GetAnesthesiaTYpe(ByVal filter As String, ByVal srCode As String, ByVal roomCatCode As String, ByVal schemeCode As String) As DataTable
-            Return Db.Table("SELECT A.AN_CODE, A.ANC_DESC, R.AMT, ROUND(R.PERCENTAGE * IFNULL((SELECT MAX(S.AMT) FROM SURGERYRATE S WHERE S.SR_CODE = @p1" &
-                            " AND S.RC_CODE = R.RC_CODE AND S.SC_CODE = R.SC_CODE), 0) / 100, 2) PercentAmount, RC.RCC_SHORTNAME RCSHORTNAME" &
+            Return Db.Table("SELECT A.AN_CODE, A.ANC_DESC, R.AMT, ROUND(R.PERCENTAGE * IFNULL((SELECT S.AMT FROM SURGERYRATE S WHERE S.SR_CODE = @p1" &
+                            " AND S.RC_CODE = R.RC_CODE AND S.SC_CODE IN (@p3, '') ORDER BY S.SC_CODE DESC LIMIT 1), 0) / 100, 2) PercentAmount, RC.RCC_SHORTNAME RCSHORTNAME" &
                             " FROM ANAESTHESIA A JOIN ANAESTHESIARATE R ON R.AN_CODE = A.AN_CODE JOIN ROOMCATEGORY RC ON RC.RC_CODE = R.RC_CODE" &
                             " WHERE UPPER(A.ANC_DESC) LIKE @p0 AND R.RC_CODE = @p2 AND (R.SC_CODE = @p3 OR (R.SC_CODE = '' AND NOT EXISTS (SELECT 1 FROM ANAESTHESIARATE X" &
                             " WHERE X.AN_CODE = R.AN_CODE AND X.RC_CODE = R.RC_CODE AND X.SC_CODE = @p3))) ORDER BY A.ANC_DESC", Pattern(filter), If(srCode, ""), If(roomCatCode, ""), If(schemeCode, ""))
         End Function
 
-        ''' <summary>The scheme's own anaesthesia rate; PercentSchemeAmount is its percentage of the surgery's scheme AMT.</summary>
+        ''' <summary>The scheme's own anaesthesia rate; PercentSchemeAmount is its percentage of the surgery's AMT for the scheme, else without one.</summary>
         Public Function getAnesthSchemeRate(ByVal srCode As String, ByVal roomCatCode As String, ByVal anCode As String, ByVal schemeCode As String) As DataTable
-            Return Db.Table("SELECT R.AMT, ROUND(R.PERCENTAGE * IFNULL((SELECT MAX(S.AMT) FROM SURGERYRATE S WHERE S.SR_CODE = @p0 AND S.RC_CODE = R.RC_CODE" &
-                            " AND S.SC_CODE = R.SC_CODE), 0) / 100, 2) PercentSchemeAmount FROM ANAESTHESIARATE R WHERE R.RC_CODE = @p1 AND R.AN_CODE = @p2 AND R.SC_CODE = @p3",
+            Return Db.Table("SELECT R.AMT, ROUND(R.PERCENTAGE * IFNULL((SELECT S.AMT FROM SURGERYRATE S WHERE S.SR_CODE = @p0 AND S.RC_CODE = R.RC_CODE" &
+                            " AND S.SC_CODE IN (@p3, '') ORDER BY S.SC_CODE DESC LIMIT 1), 0) / 100, 2) PercentSchemeAmount FROM ANAESTHESIARATE R WHERE R.RC_CODE = @p1 AND R.AN_CODE = @p2 AND R.SC_CODE = @p3",
                             srCode, roomCatCode, anCode, If(schemeCode, ""))
         End Function
 
