@@ -272,6 +272,9 @@ Partial Class passessment_assessment_aspx
         ' Unlike updReason, this panel is not assigned to a page field here. Its ID is what
         ' locates it.
         __ctrl.ID = "updSurCheck"
+        ' Conditional, it is rendered with UpdatePanel3 around it: Mono also sends an Always panel
+        ' on its own, which the browser cannot place while the repeater's header is new.
+        __ctrl.UpdateMode = Global.System.Web.UI.UpdatePanelUpdateMode.Conditional
         __result = __ctrl
         Return __result
     End Function

@@ -11,7 +11,8 @@
     <link href="../css/EMRPatientRecord.css" rel="Stylesheet" type="text/css" />
     <link href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" rel="stylesheet" />
 
-    <script language="javascript"></script>
+    <script src="../Scripts/jquery.min.js" type="text/javascript"></script>
+    <script src="Assessment.js" type="text/javascript"></script>
 
     <script type="text/javascript">
         function OnBlurEvnt(id, evt, inp) {
