@@ -41,6 +41,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub OpenWithPatientRoomCategoryAndFlag()
+        Dim b As New Browser()
+        b.Open("Assessment.aspx?DoCode=TD01&pt_no=tp000001&RomCat=TRC1&RomCatName=Test%20Ward&Flag=New&Cmodule=WE")
+        Assert.Equal("Test Plain", b.Text("lblName"))
+        Assert.Matches("<input[^>]*id=""txtPatientID""[^>]*disabled=""disabled""", b.Html)
+        Assert.Equal("TRC1", b.Value("hidRooCatCode"))
+        Assert.Contains("$('#btRoomDet').click();", b.Scripts())
+        Assert.Contains("$('#liTab2').hide();", b.Scripts())
+        Assert.Contains("$('.clsHideRates').hide();", b.Scripts())
+        ' With Flag=New the estimate is not asked for.
+        b.Post(Fields("hidAdmissReasonCode", "TR1", "txtEstimatedAmt", ""), "btnTempSave")
+        Assert.Equal("/PAssessment/DoctorAssessment.aspx?pt_no=TP000001&Cmodule=WE&IpNo=&DoCode=TD01&AdmitDate=&DataMode=SaveProcess", b.Location)
+    End Sub
+
+    <Fact>
     Public Sub FindPatient()
         Dim b As Browser = WithPatient("tp000001")
         Assert.Equal("TP000001", b.Value("txtPatientID"))
