@@ -56,8 +56,8 @@ Partial Public Class PAssessment_Assessment
         ' rows.
         _HospitalDto = _HospitalBll.Retrieve(_criteria)(0)
         ' The hospital's decimal places drive FormatNumber below and are copied to hidDecimal for
-        ' client-side use. With 2, a stored 1500 shows as "1,500.00" under a culture that groups
-        ' with commas.
+        ' client-side use. With 2, a stored 1500 shows as "1500.00", without digit grouping, so that
+        ' the labels read back with Val keep their value.
         decimalCount = Convert.ToDecimal(_HospitalDto.HospitalDecimal)
         hidDecimal.Value = decimalCount
         ' This is also outside the IsPostBack check, so the rate columns stay hidden and resized
