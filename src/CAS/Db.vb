@@ -45,6 +45,16 @@ Namespace Cylaza.Mediware.CAS.Core
             End Using
         End Function
 
+        ''' <summary>A lookup filter as a LIKE pattern: anywhere in the text, ignoring case.</summary>
+        Friend Shared Function Pattern(ByVal filter As String) As String
+            Return "%" & If(filter, "").Trim.ToUpperInvariant & "%"
+        End Function
+
+        ''' <summary>A column's value as text, "" for NULL.</summary>
+        Friend Shared Function Text(ByVal value As Object) As String
+            Return If(IsDBNull(value) OrElse value Is Nothing, "", CStr(value))
+        End Function
+
         ''' <summary>
         ''' Appends " AND column op @pN" for each condition to sql, with the fields mapped to columns.
         ''' An unknown field or operator throws rather than reaching the SQL.

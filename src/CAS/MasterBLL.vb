@@ -27,7 +27,7 @@ Namespace Cylaza.Mediware.CAS.Core
         End Function
 
         Public Function GetPatientType(ByVal filter As String) As DataTable
-            Return Db.Table("SELECT PT_CODE, PTC_DESC FROM PATIENTTYPE WHERE UPPER(PTC_DESC) LIKE @p0 ORDER BY PTC_DESC", PAssessmentBLL.Pattern(filter))
+            Return Db.Table("SELECT PT_CODE, PTC_DESC FROM PATIENTTYPE WHERE UPPER(PTC_DESC) LIKE @p0 ORDER BY PTC_DESC", Db.Pattern(filter))
         End Function
 
     End Class
@@ -59,7 +59,7 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' <summary>The hospital's doctors of the type (S for surgeons) whose names match filter.</summary>
         Public Function GetDoctorsList(ByVal docType As String, ByVal filter As String, ByVal hoCode As String) As DataTable
             Return Db.Table("SELECT D.DO_CODE, D.DOC_NAME FROM DOCTOR D JOIN DOCTORHOSPITAL H ON H.DO_CODE = D.DO_CODE AND H.MH_CODE = @p2" &
-                            " WHERE D.DOC_TYPE = @p0 AND UPPER(D.DOC_NAME) LIKE @p1 ORDER BY D.DOC_NAME", docType, PAssessmentBLL.Pattern(filter), hoCode)
+                            " WHERE D.DOC_TYPE = @p0 AND UPPER(D.DOC_NAME) LIKE @p1 ORDER BY D.DOC_NAME", docType, Db.Pattern(filter), hoCode)
         End Function
 
     End Class
@@ -69,18 +69,18 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' <summary>Insurance companies (TYPE I) and TPAs (TYPE T) whose names match filter.</summary>
         Public Function GetInsurance(ByVal filter As String) As DataTable
             Return Db.Table("SELECT IN_CODE CODE, INC_DESC NAME, 'I' TYPE FROM INSURANCE WHERE UPPER(INC_DESC) LIKE @p0" &
-                            " UNION ALL SELECT TP_CODE, TPA_NAME, 'T' FROM TPA WHERE UPPER(TPA_NAME) LIKE @p0 ORDER BY 2", PAssessmentBLL.Pattern(filter))
+                            " UNION ALL SELECT TP_CODE, TPA_NAME, 'T' FROM TPA WHERE UPPER(TPA_NAME) LIKE @p0 ORDER BY 2", Db.Pattern(filter))
         End Function
 
         Public Function GetInsurancesByInsSlNo(ByVal insSlNo As String) As InsuranceDto
             Dim dto As New InsuranceDto
             For Each r As DataRow In Db.Table("SELECT I.INC_DESC, T.TP_CODE, T.TPA_NAME, P.POC_NAME, P.INS_POLICYNO FROM PATINSURANCE P" &
                     " JOIN INSURANCE I ON I.IN_CODE = P.IN_CODE LEFT JOIN TPA T ON T.TP_CODE = P.TP_CODE WHERE P.INS_SLNO = @p0", insSlNo).Rows
-                dto.InsuranceName = PAssessmentBLL.Text(r("INC_DESC"))
-                dto.TPAId = PAssessmentBLL.Text(r("TP_CODE"))
-                dto.TPAName = PAssessmentBLL.Text(r("TPA_NAME"))
-                dto.PolicyName = PAssessmentBLL.Text(r("POC_NAME"))
-                dto.PolicyNumber = PAssessmentBLL.Text(r("INS_POLICYNO"))
+                dto.InsuranceName = Db.Text(r("INC_DESC"))
+                dto.TPAId = Db.Text(r("TP_CODE"))
+                dto.TPAName = Db.Text(r("TPA_NAME"))
+                dto.PolicyName = Db.Text(r("POC_NAME"))
+                dto.PolicyNumber = Db.Text(r("INS_POLICYNO"))
             Next
             Return dto
         End Function

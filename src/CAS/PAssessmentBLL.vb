@@ -10,14 +10,6 @@ Namespace Cylaza.Mediware.CAS.Core
     ''' </summary>
     Public Class PAssessmentBLL
 
-        Friend Shared Function Pattern(ByVal filter As String) As String
-            Return "%" & If(filter, "").Trim.ToUpperInvariant & "%"
-        End Function
-
-        Friend Shared Function Text(ByVal value As Object) As String
-            Return If(IsDBNull(value) OrElse value Is Nothing, "", CStr(value))
-        End Function
-
         ''' <summary>The estimate and advance of the patient's latest assessment before the given one, or of the latest when none is given.</summary>
         Public Function GetPreAssDetaisl(ByVal ptNo As String, ByVal assessmentCode As String) As DataTable
             Return Db.Table("SELECT PAN_ESTAMOUNT, PAN_TOBEADVCOLLECTED FROM PATASSESSMENT WHERE PT_NO = @p0 AND (@p1 = '' OR PAN_CODE < @p1) ORDER BY PAN_CODE DESC LIMIT 1", ptNo, If(assessmentCode, "").Trim)
@@ -29,7 +21,7 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ''' <summary>The IP number of the patient's current admission in the hospital, or "" when not admitted.</summary>
         Public Function GetPatientIPNo(ByVal ptNo As String, ByVal hoCode As String) As String
-            Return Text(Db.Scalar("SELECT IP_NO FROM IPADMISSION WHERE PT_NO = @p0 AND MH_CODE = @p1 AND DISCHARGEDATE IS NULL ORDER BY ADMITDATE DESC LIMIT 1", ptNo, hoCode))
+            Return Db.Text(Db.Scalar("SELECT IP_NO FROM IPADMISSION WHERE PT_NO = @p0 AND MH_CODE = @p1 AND DISCHARGEDATE IS NULL ORDER BY ADMITDATE DESC LIMIT 1", ptNo, hoCode))
         End Function
 
         Public Function GetCurrentRoomCat(ByVal ptNo As String) As DataTable
@@ -37,11 +29,11 @@ Namespace Cylaza.Mediware.CAS.Core
         End Function
 
         Public Function GetpatietGuardian(ByVal ptNo As String) As String
-            Return Text(Db.Scalar("SELECT PTC_GUARDIAN FROM PATIENT WHERE PT_NO = @p0", ptNo))
+            Return Db.Text(Db.Scalar("SELECT PTC_GUARDIAN FROM PATIENT WHERE PT_NO = @p0", ptNo))
         End Function
 
         Public Function GetPatientType(ByVal ptCode As String) As String
-            Return Text(Db.Scalar("SELECT PTC_DESC FROM PATIENTTYPE WHERE PT_CODE = @p0", ptCode))
+            Return Db.Text(Db.Scalar("SELECT PTC_DESC FROM PATIENTTYPE WHERE PT_CODE = @p0", ptCode))
         End Function
 
         ''' <summary>Rows of the assessments view A; condition is SQL that starts with AND.</summary>
@@ -60,36 +52,36 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ''' <summary>Schemes whose name matches filter; condition is SQL that starts with AND.</summary>
         Public Function GetInsurenceSchemes(ByVal filter As String, Optional ByVal condition As String = "") As DataTable
-            Return Db.Table("SELECT SC_CODE, SCC_DESC FROM SCHEME WHERE UPPER(SCC_DESC) LIKE @p0 " & condition & " ORDER BY SCC_DESC", Pattern(filter))
+            Return Db.Table("SELECT SC_CODE, SCC_DESC FROM SCHEME WHERE UPPER(SCC_DESC) LIKE @p0 " & condition & " ORDER BY SCC_DESC", Db.Pattern(filter))
         End Function
 
         Public Function GetBillHistoryUrl(ByVal hoCode As String) As String
-            Return Text(Db.Scalar("SELECT BILLHISTORYURL FROM HOSPITAL WHERE MH_CODE = @p0", hoCode))
+            Return Db.Text(Db.Scalar("SELECT BILLHISTORYURL FROM HOSPITAL WHERE MH_CODE = @p0", hoCode))
         End Function
 
         ''' <summary>Room categories, narrowed to one code and to those offered to the patient type when given.</summary>
         Public Function GetRoomType(ByVal filter As String, Optional ByVal roomCatCode As String = "", Optional ByVal ptcCode As String = "") As DataTable
             Return Db.Table("SELECT RC_CODE, RCC_DESC FROM ROOMCATEGORY WHERE UPPER(RCC_DESC) LIKE @p0 AND (@p1 = '' OR RC_CODE = @p1)" &
-                            " AND (@p2 = '' OR PT_CODE IS NULL OR PT_CODE = @p2) ORDER BY RC_CODE", Pattern(filter), If(roomCatCode, ""), If(ptcCode, ""))
+                            " AND (@p2 = '' OR PT_CODE IS NULL OR PT_CODE = @p2) ORDER BY RC_CODE", Db.Pattern(filter), If(roomCatCode, ""), If(ptcCode, ""))
         End Function
 
         Public Function GetAdmissionReason(ByVal filter As String) As DataTable
-            Return Db.Table("SELECT RS_CODE, RSC_DESC FROM ADMISSIONREASON WHERE UPPER(RSC_DESC) LIKE @p0 ORDER BY RSC_DESC", Pattern(filter))
+            Return Db.Table("SELECT RS_CODE, RSC_DESC FROM ADMISSIONREASON WHERE UPPER(RSC_DESC) LIKE @p0 ORDER BY RSC_DESC", Db.Pattern(filter))
         End Function
 
         Public Function GetCompanyName(ByVal filter As String) As DataTable
-            Return Db.Table("SELECT CU_CODE, CUC_NAME FROM COMPANY WHERE UPPER(CUC_NAME) LIKE @p0 ORDER BY CUC_NAME", Pattern(filter))
+            Return Db.Table("SELECT CU_CODE, CUC_NAME FROM COMPANY WHERE UPPER(CUC_NAME) LIKE @p0 ORDER BY CUC_NAME", Db.Pattern(filter))
         End Function
 
         Public Function GetDIagnosis(ByVal filter As String) As DataTable
-            Return Db.Table("SELECT IC_CODE, ICC_DESC FROM DIAGNOSIS WHERE UPPER(ICC_DESC) LIKE @p0 ORDER BY ICC_DESC", Pattern(filter))
+            Return Db.Table("SELECT IC_CODE, ICC_DESC FROM DIAGNOSIS WHERE UPPER(ICC_DESC) LIKE @p0 ORDER BY ICC_DESC", Db.Pattern(filter))
         End Function
 
         ''' <summary>Surgeries with a rate without a scheme in the room category, or in every category when none is given.</summary>
         Public Function GetSurgery(ByVal filter As String, ByVal roomCatCode As String) As DataTable
             Return Db.Table("SELECT DISTINCT S.SR_CODE, S.SRC_DESC, RC.RC_CODE, RC.RCC_DESC ROOMCATEGORY FROM SURGERY S" &
                             " JOIN SURGERYRATE R ON R.SR_CODE = S.SR_CODE AND R.SC_CODE = '' JOIN ROOMCATEGORY RC ON RC.RC_CODE = R.RC_CODE" &
-                            " WHERE UPPER(S.SRC_DESC) LIKE @p0 AND (@p1 = '' OR R.RC_CODE = @p1) ORDER BY S.SRC_DESC, RC.RC_CODE", Pattern(filter), If(roomCatCode, ""))
+                            " WHERE UPPER(S.SRC_DESC) LIKE @p0 AND (@p1 = '' OR R.RC_CODE = @p1) ORDER BY S.SRC_DESC, RC.RC_CODE", Db.Pattern(filter), If(roomCatCode, ""))
         End Function
 
         ''' <summary>The surgery's AMT for exactly this room category, scheme and hospital.</summary>
@@ -112,7 +104,7 @@ Namespace Cylaza.Mediware.CAS.Core
                             " AND S.RC_CODE = R.RC_CODE AND S.SC_CODE IN (@p3, '') ORDER BY S.SC_CODE DESC LIMIT 1), 0) / 100, 2) PercentAmount, RC.RCC_SHORTNAME RCSHORTNAME" &
                             " FROM ANAESTHESIA A JOIN ANAESTHESIARATE R ON R.AN_CODE = A.AN_CODE JOIN ROOMCATEGORY RC ON RC.RC_CODE = R.RC_CODE" &
                             " WHERE UPPER(A.ANC_DESC) LIKE @p0 AND R.RC_CODE = @p2 AND (R.SC_CODE = @p3 OR (R.SC_CODE = '' AND NOT EXISTS (SELECT 1 FROM ANAESTHESIARATE X" &
-                            " WHERE X.AN_CODE = R.AN_CODE AND X.RC_CODE = R.RC_CODE AND X.SC_CODE = @p3))) ORDER BY A.ANC_DESC", Pattern(filter), If(srCode, ""), If(roomCatCode, ""), If(schemeCode, ""))
+                            " WHERE X.AN_CODE = R.AN_CODE AND X.RC_CODE = R.RC_CODE AND X.SC_CODE = @p3))) ORDER BY A.ANC_DESC", Db.Pattern(filter), If(srCode, ""), If(roomCatCode, ""), If(schemeCode, ""))
         End Function
 
         ''' <summary>The scheme's own anaesthesia rate; PercentSchemeAmount is its percentage of the surgery's AMT for the scheme, else without one.</summary>
@@ -126,7 +118,7 @@ Namespace Cylaza.Mediware.CAS.Core
         Public Function GetInvestigation(ByVal filter As String, ByVal roomCatCode As String, ByVal schemeCode As String, ByVal hoCode As String) As DataTable
             Return Db.Table("SELECT I.PD_CODE, I.PDC_DESC, R.RATE FROM INVESTIGATION I JOIN INVESTIGATIONRATE R ON R.PD_CODE = I.PD_CODE" &
                             " WHERE UPPER(I.PDC_DESC) LIKE @p0 AND R.RC_CODE = @p1 AND R.SC_CODE = @p2 AND R.MH_CODE = @p3 ORDER BY I.PDC_DESC",
-                            Pattern(filter), roomCatCode, If(schemeCode, ""), hoCode)
+                            Db.Pattern(filter), roomCatCode, If(schemeCode, ""), hoCode)
         End Function
 
         ''' <summary>The investigation's rate without a scheme in the room category, or 0.</summary>
@@ -139,7 +131,7 @@ Namespace Cylaza.Mediware.CAS.Core
             Return Db.Table("SELECT D.RD_CODE AssessmentRoomCode, D.RDC_DESC AssessmentRoomDet, D.RD_DAYS AssessmentRoomDays, R.RATE AssessmentRoomRate" &
                             " FROM ROOMDETAIL D JOIN ROOMRATE R ON R.RD_CODE = D.RD_CODE AND R.MH_CODE = @p3 AND (R.SC_CODE = @p2 OR (R.SC_CODE = ''" &
                             " AND NOT EXISTS (SELECT 1 FROM ROOMRATE X WHERE X.RD_CODE = R.RD_CODE AND X.MH_CODE = R.MH_CODE AND X.SC_CODE = @p2)))" &
-                            " WHERE UPPER(D.RDC_DESC) LIKE @p0 AND D.RC_CODE = @p1 ORDER BY D.RD_CODE", Pattern(filter), roomCatCode, If(schemeCode, ""), hoCode)
+                            " WHERE UPPER(D.RDC_DESC) LIKE @p0 AND D.RC_CODE = @p1 ORDER BY D.RD_CODE", Db.Pattern(filter), roomCatCode, If(schemeCode, ""), hoCode)
         End Function
 
         Public Function GetAdmnReqDetails(ByVal assessmentCode As String) As DataTable
@@ -161,26 +153,26 @@ Namespace Cylaza.Mediware.CAS.Core
             If dt.Rows.Count = 0 Then Return Nothing
             Dim r As DataRow = dt.Rows(0)
             Dim dto As New PAssessmentDto With {
-                .AssessmentCode = CLng(r("PAN_CODE")), .AssessmentNo = Text(r("PAN_NO")), .Pt_No = Text(r("PT_NO")), .Ip_No = Text(r("IP_NO")),
-                .MH_CODE = Text(r("MH_CODE")), .UserCode = Text(r("USERCODE")), .ASSREASONCODE = Text(r("PAN_ASSREASONCODE")),
-                .ADMREASONCODE = Text(r("RS_CODE")), .ADMREASON = Text(r("RSC_DESC")), .DOCODE = Text(r("DO_CODE")), .DOCNAME = Text(r("DOC_NAME")),
-                .ROOMCATCODE = Text(r("RC_CODE")), .ROOMCATEGORY = Text(r("RCC_DESC")), .PATIENTTYPE = Text(r("PT_CODE")), .PATIENTTYPEDESC = Text(r("PTC_DESC")),
-                .SPECIALIMPLANTS = Text(r("PAN_SPECIALIMPLANTS")), .ESTIMPLANTSCOST = r("PAN_ESTIMPLANTSCOST"), .SPECIALDISPOSABLES = Text(r("PAN_SPECIALDISPOSABLES")),
-                .ESTDISPOSABLESCOST = r("PAN_ESTDISPOSABLESCOST"), .BLOODTRANSUNITS = r("PAN_BLOODTRANSUNITS"), .VENTILATOR = Text(r("PAN_VENTILATOR")),
-                .SPECIALINVESTIGATION = Text(r("PAN_SPECIALINVESTIGATION")), .PNROOMDAYS = r("PAN_PNROOMDAYS"), .ICUROOMDAYS = r("PAN_ICUROOMDAYS"),
-                .MEDICASHLESS = Text(r("PAN_MEDICASHLESS")), .TPAINSCODE = Text(r("PAN_TPAINSCODE")), .TPAINSDESC = Text(r("TPAINSDESC")), .INSTYPE = Text(r("PAN_INSTYPE")),
-                .DOCTORREMARKS = Text(r("PAN_DOCTORREMARKS")), .RINAME = Text(r("PAN_RINAME")), .RELATION = Text(r("PAN_RELATION")),
-                .PROCCUPATIONCODE = Text(r("PAN_PROCCUPATIONCODE")), .PROCCUPATIONDESC = "", .Organisation = Text(r("PAN_ORGANISATION")),
-                .PRORGANISATIONCODE = Text(r("PAN_PRORGANISATIONCODE")), .PRORGANISATION = "", .PAYCASH = Text(r("PAN_PAYCASH")),
-                .PAYCORPCR = Text(r("PAN_PAYCORPCR")), .PAYCOMPANY = Text(r("CU_CODE")), .PAYCOMPANYNAME = Text(r("CUC_NAME")),
-                .PAYINSURANCE = Text(r("PAN_PAYINSURANCE")), .ASSTPAINSCODE = Text(r("PAN_ASSTPAINSCODE")), .ASSTPAINSDESC = Text(r("ASSTPAINSDESC")),
-                .ASSINSTYPE = Text(r("PAN_ASSINSTYPE")), .INS_SLNO = Text(r("INS_SLNO")), .SC_CODE = Text(r("SC_CODE")), .APPR_DAY = r("PAN_APPR_DAY"),
-                .APPR_AMT = r("PAN_APPR_AMT"), .LetterNo = Text(r("PAN_LETTERNO")), .IMPLANT_AMT = r("PAN_IMPLANT_AMT"),
+                .AssessmentCode = CLng(r("PAN_CODE")), .AssessmentNo = Db.Text(r("PAN_NO")), .Pt_No = Db.Text(r("PT_NO")), .Ip_No = Db.Text(r("IP_NO")),
+                .MH_CODE = Db.Text(r("MH_CODE")), .UserCode = Db.Text(r("USERCODE")), .ASSREASONCODE = Db.Text(r("PAN_ASSREASONCODE")),
+                .ADMREASONCODE = Db.Text(r("RS_CODE")), .ADMREASON = Db.Text(r("RSC_DESC")), .DOCODE = Db.Text(r("DO_CODE")), .DOCNAME = Db.Text(r("DOC_NAME")),
+                .ROOMCATCODE = Db.Text(r("RC_CODE")), .ROOMCATEGORY = Db.Text(r("RCC_DESC")), .PATIENTTYPE = Db.Text(r("PT_CODE")), .PATIENTTYPEDESC = Db.Text(r("PTC_DESC")),
+                .SPECIALIMPLANTS = Db.Text(r("PAN_SPECIALIMPLANTS")), .ESTIMPLANTSCOST = r("PAN_ESTIMPLANTSCOST"), .SPECIALDISPOSABLES = Db.Text(r("PAN_SPECIALDISPOSABLES")),
+                .ESTDISPOSABLESCOST = r("PAN_ESTDISPOSABLESCOST"), .BLOODTRANSUNITS = r("PAN_BLOODTRANSUNITS"), .VENTILATOR = Db.Text(r("PAN_VENTILATOR")),
+                .SPECIALINVESTIGATION = Db.Text(r("PAN_SPECIALINVESTIGATION")), .PNROOMDAYS = r("PAN_PNROOMDAYS"), .ICUROOMDAYS = r("PAN_ICUROOMDAYS"),
+                .MEDICASHLESS = Db.Text(r("PAN_MEDICASHLESS")), .TPAINSCODE = Db.Text(r("PAN_TPAINSCODE")), .TPAINSDESC = Db.Text(r("TPAINSDESC")), .INSTYPE = Db.Text(r("PAN_INSTYPE")),
+                .DOCTORREMARKS = Db.Text(r("PAN_DOCTORREMARKS")), .RINAME = Db.Text(r("PAN_RINAME")), .RELATION = Db.Text(r("PAN_RELATION")),
+                .PROCCUPATIONCODE = Db.Text(r("PAN_PROCCUPATIONCODE")), .PROCCUPATIONDESC = "", .Organisation = Db.Text(r("PAN_ORGANISATION")),
+                .PRORGANISATIONCODE = Db.Text(r("PAN_PRORGANISATIONCODE")), .PRORGANISATION = "", .PAYCASH = Db.Text(r("PAN_PAYCASH")),
+                .PAYCORPCR = Db.Text(r("PAN_PAYCORPCR")), .PAYCOMPANY = Db.Text(r("CU_CODE")), .PAYCOMPANYNAME = Db.Text(r("CUC_NAME")),
+                .PAYINSURANCE = Db.Text(r("PAN_PAYINSURANCE")), .ASSTPAINSCODE = Db.Text(r("PAN_ASSTPAINSCODE")), .ASSTPAINSDESC = Db.Text(r("ASSTPAINSDESC")),
+                .ASSINSTYPE = Db.Text(r("PAN_ASSINSTYPE")), .INS_SLNO = Db.Text(r("INS_SLNO")), .SC_CODE = Db.Text(r("SC_CODE")), .APPR_DAY = r("PAN_APPR_DAY"),
+                .APPR_AMT = r("PAN_APPR_AMT"), .LetterNo = Db.Text(r("PAN_LETTERNO")), .IMPLANT_AMT = r("PAN_IMPLANT_AMT"),
                 .SPECIALDISPOSABLES_AMT = r("PAN_DISPOSABLES_AMT"), .SPECIALINVESTIGATION_AMT = r("PAN_INVESTIGATION_AMT"), .SURGERY_AMT = r("PAN_SURGERY_AMT"),
                 .ROOM_AMT = r("PAN_ROOM_AMT"), .InvestigationCost = r("PAN_INVESTIGATIONCOST"), .MedicationAndOtherCharges = r("PAN_MEDICATIONCHARGES"),
                 .TOTAL_AMT = r("PAN_TOTAL_AMT"), .ESTAMOUNT = r("PAN_ESTAMOUNT"), .TOBEADVCOLLECTED = r("PAN_TOBEADVCOLLECTED"),
-                .PREVESTAMOUNT = r("PAN_PREVESTAMOUNT"), .PREVADVCOLLECTED = r("PAN_PREVADVCOLLECTED"), .REMARKS = Text(r("PAN_REMARKS")),
-                .ASSESSMENTPENDING = Text(r("PAN_PENDING")), .FINAL_ASSESSMENT = Text(r("PAN_FINAL")), .ADMNSLNO = Text(r("ADMNSLNO")),
+                .PREVESTAMOUNT = r("PAN_PREVESTAMOUNT"), .PREVADVCOLLECTED = r("PAN_PREVADVCOLLECTED"), .REMARKS = Db.Text(r("PAN_REMARKS")),
+                .ASSESSMENTPENDING = Db.Text(r("PAN_PENDING")), .FINAL_ASSESSMENT = Db.Text(r("PAN_FINAL")), .ADMNSLNO = Db.Text(r("ADMNSLNO")),
                 .AssSurgeryDtoList = New List(Of AssessmentSurgeryDto), .AssInvestDtoList = New List(Of AssessmentInvestigationDto),
                 .AssRoomDtoList = New List(Of AssessmentRoomsDto)}
             If Not IsDBNull(r("PAN_ASMTDATE")) Then dto.ASMTDATE = r("PAN_ASMTDATE")
@@ -190,28 +182,28 @@ Namespace Cylaza.Mediware.CAS.Core
 
             For Each s As DataRow In Db.Table("SELECT S.*, SR.SRC_DESC, AN.ANC_DESC, D.DOC_NAME FROM PATASSSURGERY S LEFT JOIN SURGERY SR ON SR.SR_CODE = S.SR_CODE" &
                     " LEFT JOIN ANAESTHESIA AN ON AN.AN_CODE = S.AN_CODE LEFT JOIN DOCTOR D ON D.DO_CODE = S.DO_CODE WHERE S.PAN_CODE = @p0 ORDER BY S.SLNO", dto.AssessmentCode).Rows
-                Dim surgery As New AssessmentSurgeryDto With {.AssessmentCode = dto.AssessmentCode, .SurgeryCode = Text(s("SR_CODE")), .SurgeryDesc = Text(s("SRC_DESC")),
-                    .AnathesiaCode = Text(s("AN_CODE")), .AnathesiaType = Text(s("ANC_DESC")), .RoomCatCode = Text(s("RC_CODE")), .SurgenCode = Text(s("DO_CODE")),
-                    .SurgName = Text(s("DOC_NAME")), .TotalAmount = s("TOTAL_AMT"), .SurgeryBalenceAmount = s("SURGERY_AMT"), .TheatreCharge = s("THEATRE_AMT"),
+                Dim surgery As New AssessmentSurgeryDto With {.AssessmentCode = dto.AssessmentCode, .SurgeryCode = Db.Text(s("SR_CODE")), .SurgeryDesc = Db.Text(s("SRC_DESC")),
+                    .AnathesiaCode = Db.Text(s("AN_CODE")), .AnathesiaType = Db.Text(s("ANC_DESC")), .RoomCatCode = Db.Text(s("RC_CODE")), .SurgenCode = Db.Text(s("DO_CODE")),
+                    .SurgName = Db.Text(s("DOC_NAME")), .TotalAmount = s("TOTAL_AMT"), .SurgeryBalenceAmount = s("SURGERY_AMT"), .TheatreCharge = s("THEATRE_AMT"),
                     .AnesthesiaCharge = s("ANAESTHESIA_AMT")}
                 If Not IsDBNull(s("EXPTDATE")) Then surgery.AssSurgeryExptDate = s("EXPTDATE")
                 dto.AssSurgeryDtoList.Add(surgery)
             Next
             For Each i As DataRow In Db.Table("SELECT V.PD_CODE, I.PDC_DESC, V.TOTAL_AMT FROM PATASSINVESTIGATION V LEFT JOIN INVESTIGATION I ON I.PD_CODE = V.PD_CODE" &
                     " WHERE V.PAN_CODE = @p0 ORDER BY V.SLNO", dto.AssessmentCode).Rows
-                dto.AssInvestDtoList.Add(New AssessmentInvestigationDto With {.AssessmentCode = dto.AssessmentCode, .InvestigationCode = Text(i("PD_CODE")),
-                    .InvestigationDesc = Text(i("PDC_DESC")), .TotalAmount = i("TOTAL_AMT")})
+                dto.AssInvestDtoList.Add(New AssessmentInvestigationDto With {.AssessmentCode = dto.AssessmentCode, .InvestigationCode = Db.Text(i("PD_CODE")),
+                    .InvestigationDesc = Db.Text(i("PDC_DESC")), .TotalAmount = i("TOTAL_AMT")})
             Next
             For Each m As DataRow In Db.Table("SELECT R.RD_CODE, D.RDC_DESC, R.DAYS, R.RATE, R.TOTAL_AMT FROM PATASSROOM R LEFT JOIN ROOMDETAIL D ON D.RD_CODE = R.RD_CODE" &
                     " WHERE R.PAN_CODE = @p0 ORDER BY R.SLNO", dto.AssessmentCode).Rows
-                dto.AssRoomDtoList.Add(New AssessmentRoomsDto With {.AssessmentCode = dto.AssessmentCode, .AssessmentRoomCode = Text(m("RD_CODE")),
-                    .AssessmentRoomDet = Text(m("RDC_DESC")), .AssessmentRoomDays = m("DAYS"), .AssessmentRoomRate = m("RATE"), .TotalAmount = m("TOTAL_AMT")})
+                dto.AssRoomDtoList.Add(New AssessmentRoomsDto With {.AssessmentCode = dto.AssessmentCode, .AssessmentRoomCode = Db.Text(m("RD_CODE")),
+                    .AssessmentRoomDet = Db.Text(m("RDC_DESC")), .AssessmentRoomDays = m("DAYS"), .AssessmentRoomRate = m("RATE"), .TotalAmount = m("TOTAL_AMT")})
             Next
             If dto.ADMN Then
                 Dim request As DataRow = Db.Table("SELECT Q.DO_CODE, D.DOC_NAME, Q.REMARKS FROM ADMNREQUEST Q JOIN DOCTOR D ON D.DO_CODE = Q.DO_CODE WHERE Q.ADMNSLNO = @p0", dto.ADMNSLNO).Rows(0)
-                dto.REQDOCODE = Text(request("DO_CODE"))
-                dto.REQDOCNAME = Text(request("DOC_NAME"))
-                dto.ADMNREMARKS = Text(request("REMARKS"))
+                dto.REQDOCODE = Db.Text(request("DO_CODE"))
+                dto.REQDOCNAME = Db.Text(request("DOC_NAME"))
+                dto.ADMNREMARKS = Db.Text(request("REMARKS"))
             End If
             Return dto
         End Function
