@@ -72,9 +72,14 @@ Public Class BrowserTests
         Element("#divLookup a", "click")
     End Sub
 
+    ''' <summary>Marks the next partial postback's end in window.postedBack.</summary>
+    Private Sub ExpectPostBack()
+        Js("window.postedBack = false; Sys.WebForms.PageRequestManager.getInstance().add_endRequest(function () { window.postedBack = true; });")
+    End Sub
+
     ''' <summary>Clicks and waits for the partial postback it starts to end.</summary>
     Private Sub ClickAndWait(ByVal css As String)
-        Js("window.postedBack = false; Sys.WebForms.PageRequestManager.getInstance().add_endRequest(function () { window.postedBack = true; });")
+        ExpectPostBack()
         Element(css, "click")
         WaitFor("window.postedBack")
     End Sub
@@ -89,7 +94,7 @@ Public Class BrowserTests
             WaitFor("window.$ && $('#txtPatientID').length")
         End If
         Element("#txtPatientID", "value", "TP000001")
-        Js("window.postedBack = false; Sys.WebForms.PageRequestManager.getInstance().add_endRequest(function () { window.postedBack = true; });")
+        ExpectPostBack()
         Element("#txtPatientID", "value", ChrW(&HE007))
         WaitFor("window.postedBack && $('#lblName').text().trim() == 'Test Plain'")
         Pick("#txtRoomCategory", "test w")

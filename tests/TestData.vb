@@ -18,25 +18,21 @@ Public Module TestData
     End Sub
 
     Public Sub Execute(ByVal sql As String, ByVal ParamArray values() As Object)
-        Using con As New MySqlConnection(ConfigurationManager.ConnectionStrings("CAS").ConnectionString)
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i As Integer = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Run(sql, values, Function(cmd) cmd.ExecuteNonQuery())
     End Sub
 
     Public Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
+        Return Run(sql, values, Function(cmd) cmd.ExecuteScalar())
+    End Function
+
+    Private Function Run(ByVal sql As String, ByVal values() As Object, ByVal action As Func(Of MySqlCommand, Object)) As Object
         Using con As New MySqlConnection(ConfigurationManager.ConnectionStrings("CAS").ConnectionString)
             con.Open()
             Using cmd As New MySqlCommand(sql, con)
                 For i As Integer = 0 To values.Length - 1
                     cmd.Parameters.AddWithValue("@p" & i, values(i))
                 Next
-                Return cmd.ExecuteScalar()
+                Return action(cmd)
             End Using
         End Using
     End Function
