@@ -107,8 +107,8 @@ Partial Public Class PAssessment_Assessment
                     If Me.hidSchemeCode.Value.Trim.Length > 0 Then
                         Dim dtAnesthSchemeRate As New DataTable
                         ' This lookup uses the page-level room category in hidRooCatCode and the
-                        ' code in hidSchCode. The surgery charge uses the row's own room category.
-                        dtAnesthSchemeRate = objAssBll.getAnesthSchemeRate(CType(itm.FindControl("hidSurgery"), HtmlInputHidden).Value, Me.hidRooCatCode.Value.Trim, CType(itm.FindControl("hidAnesthesia"), HtmlInputHidden).Value, Me.hidSchCode.Value)
+                        ' chosen scheme in hidSchemeCode. The surgery charge uses the row's own room category.
+                        dtAnesthSchemeRate = objAssBll.getAnesthSchemeRate(CType(itm.FindControl("hidSurgery"), HtmlInputHidden).Value, Me.hidRooCatCode.Value.Trim, CType(itm.FindControl("hidAnesthesia"), HtmlInputHidden).Value, Me.hidSchemeCode.Value)
                         If dtAnesthSchemeRate.Rows.Count > 0 Then
                             ' A positive PercentSchemeAmount takes precedence. A null or zero
                             ' value falls back to AMT.

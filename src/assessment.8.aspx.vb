@@ -91,7 +91,7 @@ Partial Public Class PAssessment_Assessment
                     dRow("DoCode") = CType(rItem.FindControl("HidDocCode"), HtmlInputHidden).Value
                     AnesthesiaAmount = 0
                     If hidSchemeCode.Value.Trim().Length > 0 Then
-                        dtAnesthesiaTemp = PAssessmentBll.getAnesthSchemeRate(CType(rItem.FindControl("hidSurgery"), HtmlInputHidden).Value, hidRooCatCode.Value.Trim(), CType(rItem.FindControl("hidAnesthesia"), HtmlInputHidden).Value, hidSchCode.Value)
+                        dtAnesthesiaTemp = PAssessmentBll.getAnesthSchemeRate(CType(rItem.FindControl("hidSurgery"), HtmlInputHidden).Value, hidRooCatCode.Value.Trim(), CType(rItem.FindControl("hidAnesthesia"), HtmlInputHidden).Value, hidSchemeCode.Value)
                         ' The scheme rate wins. PercentSchemeAmount is used when present and
                         ' positive, otherwise AMT.
                         If dtAnesthesiaTemp.Rows.Count > 0 Then

@@ -107,6 +107,9 @@ Public Class BrowserTests
         Pick("#txtAdissionReason", "test r")
         Assert.Equal("TR1", Js("return $('#hidAdmissReasonCode').val();"))
         Element("#txtAdmissionDate", "value", "22/12/2026")
+        Element("#chkAdmnResQ", "click")
+        Pick("#txtAdmDoctor", "surgeon")
+        Assert.Equal("TD02", Js("return $('#hidAdmDoctor').val();"))
         Element("input[id$=txtExpDate]", "value", "23/12/2026")
         Pick("input[id$=txtSurgery]", "test surgery a")
         Pick("input[id$=txtDocName]", "surgeon")
@@ -129,6 +132,11 @@ Public Class BrowserTests
         ClickAndWait("#btnSave")
         WaitFor("$('#divMessage').text().indexOf('Data saved successfully') >= 0")
         Assert.StartsWith("T01/", CStr(Js("return $('#lblAssessmentCode').text().trim();")))
+        Assert.Equal("TD02", TestData.Scalar("SELECT DO_CODE FROM ADMNREQUEST WHERE PAN_CODE = @p0", CLng(Js("return $('#lblAssessmentNo').text();"))))
+        ' Opened to view after the save: the assessment cannot be changed, its other jobs stay open.
+        Assert.Equal(True, Js("return $('#txtEstimatedAmt').prop('disabled');"))
+        ClickAndWait("#btnCalculateAll")
+        WaitFor("$('#divMessage').text().indexOf('Recalculated successfully') >= 0")
     End Sub
 
     <Fact>

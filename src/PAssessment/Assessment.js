@@ -42,9 +42,9 @@ function ClickTab() {
     $('#tab-2').show();
 }
 
-// A saved assessment opened to view: nothing can be changed or saved.
+// A saved assessment opened to view: nothing in it can be changed; the buttons stay as the server set them.
 function DisableView() {
-    $('#form1').find('input, select, textarea').not('[type=hidden], #btnView, #btnPrint').prop('disabled', true);
+    $('#form1').find('input, select, textarea').not('[type=hidden], [type=button], [type=submit]').prop('disabled', true);
 }
 
 // The date boxes take a date typed as dd/MM/yyyy.
@@ -94,6 +94,7 @@ var lookups = [
     { box: '#txtScheme', type: 'Scheme' },
     { box: 'input[id$=txtSurgery]', type: 'Surgery', data: function () { return { sRoomCatCode: $('#hidRooCatCode').val(), SchemCode: $('#hidSchemeCode').val() }; } },
     { box: 'input[id$=txtDocName]', type: 'SURGEON' },
+    { box: '#txtAdmDoctor', type: 'SURGEON' },
     {
         box: 'input[id$=txtAnesthesia]', type: 'Anesthesia', data: function () {
             return { SurCode: footerField('hidSurgery').val(), RoomCode: footerField('hiRoomCatCode').val(), SchemCode: $('#hidSchemeCode').val() };
@@ -263,8 +264,10 @@ function InsertSurgery(label, code, amount, roomCatCode, theatre) {
     hideLookup();
 }
 
+// Fills the admission request's doctor, or the surgery row's, as the box typed in.
 function InsertSurgenDoctor(name, code) {
     $(lookupBox).val(name);
+    if (lookupBox.id == 'txtAdmDoctor') { $('#hidAdmDoctor').val(code); hideLookup(); return; }
     footerField('HidDocName').val(name);
     footerField('HidDocCode').val(code);
     hideLookup();
