@@ -65,6 +65,7 @@ Public Class BusinessLayerTests
         Assert.Equal({"TRD1", "TRD2"}, Column(rooms, "AssessmentRoomCode"))
         Assert.Equal({"800.00", "200.00"}, Column(rooms, "AssessmentRoomRate"))
         Assert.Equal({"2", "2"}, Column(rooms, "AssessmentRoomDays"))
+        Assert.Equal({"3000.00", "500.00", "5000.00"}, Column(assessments.GetRoomDet("", "TRC2", "TSC1", "T01"), "AssessmentRoomRate"))
     End Sub
 
     Private Shared Function NewAssessment() As PAssessmentDto

@@ -10,9 +10,11 @@ INSERT INTO DEATHREGISTER VALUES ('TP000004', '2026-01-01');
 INSERT INTO DOCTOR VALUES ('TD01', 'Test Doctor One', 'C'), ('TD02', 'Test Surgeon Two', 'S');
 INSERT INTO DOCTORHOSPITAL VALUES ('TD01', 'T01'), ('TD02', 'T01');
 INSERT INTO ROOMCATEGORY VALUES ('TRC1', 'Test Ward', 'TW', NULL), ('TRC2', 'Test Suite', 'TS', 'TCORP');
-INSERT INTO ROOMDETAIL VALUES ('TRD1', 'Test bed', 'TRC1', 2), ('TRD2', 'Test nursing', 'TRC1', 2), ('TRD3', 'Test suite bed', 'TRC2', 1);
+INSERT INTO ROOMDETAIL VALUES ('TRD1', 'Test bed', 'TRC1', 2), ('TRD2', 'Test nursing', 'TRC1', 2), ('TRD3', 'Test suite bed', 'TRC2', 1),
+  ('TRD1', 'Test bed', 'TRC2', 1), ('TRD2', 'Test nursing', 'TRC2', 1);
 INSERT INTO SCHEME VALUES ('TSC1', 'Test Scheme');
-INSERT INTO ROOMRATE VALUES ('TRD1', '', 'T01', 1000), ('TRD2', '', 'T01', 200), ('TRD1', 'TSC1', 'T01', 800), ('TRD3', '', 'T01', 5000);
+INSERT INTO ROOMRATE VALUES ('TRD1', 'TRC1', '', 'T01', 1000), ('TRD2', 'TRC1', '', 'T01', 200), ('TRD1', 'TRC1', 'TSC1', 'T01', 800),
+  ('TRD3', 'TRC2', '', 'T01', 5000), ('TRD1', 'TRC2', '', 'T01', 3000), ('TRD2', 'TRC2', '', 'T01', 500);
 INSERT INTO IPADMISSION VALUES ('TIP00', 'TP000002', 'T01', 'TRC2', '2026-01-01', '2026-01-05'), ('TIP01', 'TP000002', 'T01', 'TRC1', '2026-02-01', NULL);
 INSERT INTO SURGERY VALUES ('TS01', 'Test Surgery A'), ('TS02', 'Test Surgery B');
 INSERT INTO SURGERYRATE VALUES ('TS01', 'TRC1', '', 'T01', 10000), ('TS01', 'TRC1', 'TSC1', 'T01', 8000), ('TS01', 'TRC2', '', 'T01', 15000),

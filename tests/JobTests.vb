@@ -274,15 +274,18 @@ Public Class JobTests
 
     <Fact>
     Public Sub PriceEveryRoomCategory()
-        Dim b As Browser = WithDetails("TP000001")
+        Dim b As Browser = WithDetails("TP000005")
         b.Post(Nothing, eventTarget:="btnCalculateAll")
         Assert.Contains("Assessment not yet saved, please save assessment ", b.Scripts())
-        b.Post(SaveFields("20000"), "btnTempSave")
+        Dim request As Dictionary(Of String, String) = SaveFields("20000")
+        request("txtPatientID") = "TP000005"
+        b.Post(request, "btnTempSave")
         Dim code As String = b.Text("lblAssessmentNo")
         b.Post(Nothing, eventTarget:="btnCalculateAll")
         Assert.Contains("Recalculated successfully  ", b.Scripts())
         Assert.Equal(17900D, CDec(TestData.Scalar("SELECT TOTAL_AMT FROM ASSRECALCULATE WHERE PAN_CODE = @p0 AND RC_CODE = 'TRC1'", code)))
-        Assert.Null(TestData.Scalar("SELECT TOTAL_AMT FROM ASSRECALCULATE WHERE PAN_CODE = @p0 AND RC_CODE = 'TRC2'", code))
+        ' The rooms of Test Ward at Test Suite's own rates: 15000 + 4000 + 700 + 2 x 3000 + 2 x 500.
+        Assert.Equal(26700D, CDec(TestData.Scalar("SELECT TOTAL_AMT FROM ASSRECALCULATE WHERE PAN_CODE = @p0 AND RC_CODE = 'TRC2'", code)))
     End Sub
 
     <Fact>

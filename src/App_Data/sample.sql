@@ -15,13 +15,13 @@ INSERT INTO DOCTOR VALUES ('D001', 'Dr. Meera Iyer', 'C'), ('D002', 'Dr. Arjun R
 INSERT INTO DOCTORHOSPITAL VALUES ('D001', 'H01'), ('D002', 'H01'), ('D003', 'H01');
 INSERT INTO ROOMCATEGORY VALUES ('GEN', 'General Ward', 'GW', NULL), ('SEMI', 'Semi Private', 'SP', NULL),
   ('PVT', 'Private Room', 'PR', NULL), ('DLX', 'Deluxe Suite', 'DX', 'CORP');
-INSERT INTO ROOMDETAIL VALUES ('GWBED', 'General ward bed', 'GEN', 3), ('GWNUR', 'Nursing charges', 'GEN', 3),
-  ('SPBED', 'Semi private bed', 'SEMI', 3), ('SPNUR', 'Nursing charges', 'SEMI', 3),
-  ('PRBED', 'Private room bed', 'PVT', 3), ('PRNUR', 'Nursing charges', 'PVT', 3), ('DXBED', 'Deluxe suite', 'DLX', 3);
+INSERT INTO ROOMDETAIL VALUES ('BED', 'Bed charges', 'GEN', 3), ('NUR', 'Nursing charges', 'GEN', 3),
+  ('BED', 'Bed charges', 'SEMI', 3), ('NUR', 'Nursing charges', 'SEMI', 3),
+  ('BED', 'Bed charges', 'PVT', 3), ('NUR', 'Nursing charges', 'PVT', 3), ('DXBED', 'Deluxe suite', 'DLX', 3);
 INSERT INTO SCHEME VALUES ('SC01', 'Star Health Gold'), ('SC02', 'Government Employee Scheme');
-INSERT INTO ROOMRATE VALUES ('GWBED', '', 'H01', 1000), ('GWNUR', '', 'H01', 300), ('SPBED', '', 'H01', 2500),
-  ('SPNUR', '', 'H01', 500), ('PRBED', '', 'H01', 4000), ('PRNUR', '', 'H01', 800), ('DXBED', '', 'H01', 6000),
-  ('SPBED', 'SC01', 'H01', 2000);
+INSERT INTO ROOMRATE VALUES ('BED', 'GEN', '', 'H01', 1000), ('NUR', 'GEN', '', 'H01', 300), ('BED', 'SEMI', '', 'H01', 2500),
+  ('NUR', 'SEMI', '', 'H01', 500), ('BED', 'PVT', '', 'H01', 4000), ('NUR', 'PVT', '', 'H01', 800), ('DXBED', 'DLX', '', 'H01', 6000),
+  ('BED', 'SEMI', 'SC01', 'H01', 2000);
 INSERT INTO IPADMISSION VALUES ('IP2026001', '00000101', 'H01', 'SEMI', '2026-12-10', NULL);
 INSERT INTO SURGERY VALUES ('S001', 'Appendectomy'), ('S002', 'Cholecystectomy'), ('S003', 'Hernia Repair');
 INSERT INTO SURGERYRATE VALUES ('S001', 'GEN', '', 'H01', 20000), ('S001', 'SEMI', '', 'H01', 25000), ('S001', 'PVT', '', 'H01', 30000),

@@ -129,8 +129,8 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' <summary>The rooms of the category with their days and day rate for the scheme, else without a scheme.</summary>
         Public Function GetRoomDet(ByVal filter As String, ByVal roomCatCode As String, ByVal schemeCode As String, ByVal hoCode As String) As DataTable
             Return Db.Table("SELECT D.RD_CODE AssessmentRoomCode, D.RDC_DESC AssessmentRoomDet, D.RD_DAYS AssessmentRoomDays, R.RATE AssessmentRoomRate" &
-                            " FROM ROOMDETAIL D JOIN ROOMRATE R ON R.RD_CODE = D.RD_CODE AND R.MH_CODE = @p3 AND (R.SC_CODE = @p2 OR (R.SC_CODE = ''" &
-                            " AND NOT EXISTS (SELECT 1 FROM ROOMRATE X WHERE X.RD_CODE = R.RD_CODE AND X.MH_CODE = R.MH_CODE AND X.SC_CODE = @p2)))" &
+                            " FROM ROOMDETAIL D JOIN ROOMRATE R ON R.RD_CODE = D.RD_CODE AND R.RC_CODE = D.RC_CODE AND R.MH_CODE = @p3 AND (R.SC_CODE = @p2 OR (R.SC_CODE = ''" &
+                            " AND NOT EXISTS (SELECT 1 FROM ROOMRATE X WHERE X.RD_CODE = R.RD_CODE AND X.RC_CODE = R.RC_CODE AND X.MH_CODE = R.MH_CODE AND X.SC_CODE = @p2)))" &
                             " WHERE UPPER(D.RDC_DESC) LIKE @p0 AND D.RC_CODE = @p1 ORDER BY D.RD_CODE", Db.Pattern(filter), roomCatCode, If(schemeCode, ""), hoCode)
         End Function
 
@@ -194,7 +194,8 @@ Namespace Cylaza.Mediware.CAS.Core
                 dto.AssInvestDtoList.Add(New AssessmentInvestigationDto With {.AssessmentCode = dto.AssessmentCode, .InvestigationCode = Db.Text(i("PD_CODE")),
                     .InvestigationDesc = Db.Text(i("PDC_DESC")), .TotalAmount = i("TOTAL_AMT")})
             Next
-            For Each m As DataRow In Db.Table("SELECT R.RD_CODE, D.RDC_DESC, R.DAYS, R.RATE, R.TOTAL_AMT FROM PATASSROOM R LEFT JOIN ROOMDETAIL D ON D.RD_CODE = R.RD_CODE" &
+            For Each m As DataRow In Db.Table("SELECT R.RD_CODE, D.RDC_DESC, R.DAYS, R.RATE, R.TOTAL_AMT FROM PATASSROOM R JOIN PATASSESSMENT A ON A.PAN_CODE = R.PAN_CODE" &
+                    " LEFT JOIN ROOMDETAIL D ON D.RD_CODE = R.RD_CODE AND D.RC_CODE = A.RC_CODE" &
                     " WHERE R.PAN_CODE = @p0 ORDER BY R.SLNO", dto.AssessmentCode).Rows
                 dto.AssRoomDtoList.Add(New AssessmentRoomsDto With {.AssessmentCode = dto.AssessmentCode, .AssessmentRoomCode = Db.Text(m("RD_CODE")),
                     .AssessmentRoomDet = Db.Text(m("RDC_DESC")), .AssessmentRoomDays = m("DAYS"), .AssessmentRoomRate = m("RATE"), .TotalAmount = m("TOTAL_AMT")})
