@@ -100,8 +100,7 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' scheme, else without one.
         ''' </summary>
         Public Function GetAnesthesiaTYpe(ByVal filter As String, ByVal srCode As String, ByVal roomCatCode As String, ByVal schemeCode As String) As DataTable
-            Return Db.Table("SELECT A.AN_CODE, A.ANC_DESC, R.AMT, ROUND(R.PERCENTAGE * IFNULL((SELECT S.AMT FROM SURGERYRATE S WHERE S.SR_CODE = @p1" &
-                            " AND S.RC_CODE = R.RC_CODE AND S.SC_CODE IN (@p3, '') ORDER BY S.SC_CODE DESC LIMIT 1), 0) / 100, 2) PercentAmount, RC.RCC_SHORTNAME RCSHORTNAME" &
+            Return Db.Table("SELECT A.AN_CODE, A.ANC_DESC, R.AMT, " & ShareOfSurgery("@p1", "@p3") & " PercentAmount, RC.RCC_SHORTNAME RCSHORTNAME" &
                             " FROM ANAESTHESIA A JOIN ANAESTHESIARATE R ON R.AN_CODE = A.AN_CODE JOIN ROOMCATEGORY RC ON RC.RC_CODE = R.RC_CODE" &
                             " WHERE UPPER(A.ANC_DESC) LIKE @p0 AND R.RC_CODE = @p2 AND (R.SC_CODE = @p3 OR (R.SC_CODE = '' AND NOT EXISTS (SELECT 1 FROM ANAESTHESIARATE X" &
                             " WHERE X.AN_CODE = R.AN_CODE AND X.RC_CODE = R.RC_CODE AND X.SC_CODE = @p3))) ORDER BY A.ANC_DESC", Db.Pattern(filter), If(srCode, ""), If(roomCatCode, ""), If(schemeCode, ""))
@@ -109,9 +108,17 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ''' <summary>The scheme's own anaesthesia rate; PercentSchemeAmount is its percentage of the surgery's AMT for the scheme, else without one.</summary>
         Public Function getAnesthSchemeRate(ByVal srCode As String, ByVal roomCatCode As String, ByVal anCode As String, ByVal schemeCode As String) As DataTable
-            Return Db.Table("SELECT R.AMT, ROUND(R.PERCENTAGE * IFNULL((SELECT S.AMT FROM SURGERYRATE S WHERE S.SR_CODE = @p0 AND S.RC_CODE = R.RC_CODE" &
-                            " AND S.SC_CODE IN (@p3, '') ORDER BY S.SC_CODE DESC LIMIT 1), 0) / 100, 2) PercentSchemeAmount FROM ANAESTHESIARATE R WHERE R.RC_CODE = @p1 AND R.AN_CODE = @p2 AND R.SC_CODE = @p3",
+            Return Db.Table("SELECT R.AMT, " & ShareOfSurgery("@p0", "@p3") & " PercentSchemeAmount FROM ANAESTHESIARATE R WHERE R.RC_CODE = @p1 AND R.AN_CODE = @p2 AND R.SC_CODE = @p3",
                             srCode, roomCatCode, anCode, If(schemeCode, ""))
+        End Function
+
+        ''' <summary>
+        ''' SQL for the anaesthesia rate R's PERCENTAGE of the surgery's AMT in R's room category, for the
+        ''' scheme else without one (0 without a rate), rounded to 2 places; the arguments name the parameters.
+        ''' </summary>
+        Private Shared Function ShareOfSurgery(ByVal srCodeParameter As String, ByVal schemeParameter As String) As String
+            Return "ROUND(R.PERCENTAGE * IFNULL((SELECT S.AMT FROM SURGERYRATE S WHERE S.SR_CODE = " & srCodeParameter & " AND S.RC_CODE = R.RC_CODE" &
+                   " AND S.SC_CODE IN (" & schemeParameter & ", '') ORDER BY S.SC_CODE DESC LIMIT 1), 0) / 100, 2)"
         End Function
 
         ''' <summary>Investigations priced in the room category for exactly this scheme and hospital.</summary>
