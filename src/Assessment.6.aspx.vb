@@ -172,6 +172,8 @@ Partial Class PAssessment_Assessment
                                     dtAmbul = Nothing
                                     dtAmbul = objPAdmission.GetSurgeryAmt(drSurg("SR_CODE").ToString, drSurg("RC_CODE").ToString, "", HttpContext.Current.Session("HoCode"))
                                 End If
+                                ' A surgery without a rate row in this hospital is listed at 0.
+                                If dtAmbul.Rows.Count <= 0 Then dtAmbul.Rows.Add(0)
                                 decValue = 0.0
                                 decValue = objPAdmission.GetThatreAmount(drSurg("SR_CODE").ToString, drSurg("RC_CODE").ToString, paramData("SchemCode"))
 

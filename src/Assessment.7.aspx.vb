@@ -86,6 +86,8 @@ Partial Public Class PAssessment_Assessment
                     Else
                         dtSurAmount = objAssBll.GetSurgeryAmt(strSurCode.Trim, strSurRoomCode.Trim, "", Session("HoCode"))
                     End If
+                    ' A surgery without a rate row in this hospital is priced at 0.
+                    If dtSurAmount.Rows.Count <= 0 Then dtSurAmount.Rows.Add(0)
 
                     Dim lblExpDate = CType(itm.FindControl("lblExpDate"), HtmlGenericControl)
                     ' The date comes from the row label in dd/MM/yyyy form. If it fails to parse,
@@ -158,8 +160,7 @@ Partial Public Class PAssessment_Assessment
                     drSurgery("TheatAMount") = dblThreatAmt
                     TheatreTotal += dblThreatAmt
 
-                    ' This reads the first row of whichever surgery lookup ran last. An empty
-                    ' result throws here and fails the whole recalculation.
+                    ' This reads the first row of whichever surgery lookup ran last.
                     drSurgery("BalenceAmount") = dtSurAmount.Rows(0)("AMT")
                     SurgeryTotal += dtSurAmount.Rows(0)("AMT")
                     drSurgery("SurRmCode") = strSurRoomCode.Trim

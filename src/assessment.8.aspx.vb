@@ -75,6 +75,8 @@ Partial Public Class PAssessment_Assessment
                     Else
                         dtTemp = PAssessmentBll.GetSurgeryAmt(SurgeryCode.Trim(), hidRooCatCode.Value.Trim(), "", Session("HoCode"))
                     End If
+                    ' A surgery without a rate row in this room category is priced at 0.
+                    If dtTemp.Rows.Count <= 0 Then dtTemp.Rows.Add(0)
 
                     ExptDate = CType(rItem.FindControl("lblExpDate"), HtmlGenericControl)
                     ' The expected date must parse as dd/MM/yyyy. Otherwise the Catch logs it,
@@ -143,8 +145,6 @@ Partial Public Class PAssessment_Assessment
 
                     Total_Theatre_Charge += ThatreAmount
 
-                    ' If the fallback lookup also returned no row, Rows(0) throws and the whole
-                    ' recalculation fails through the Catch.
                     dRow("BalenceAmount") = dtTemp.Rows(0)("AMT")
                     ' Sum of the base surgery amounts (AMT), shown in lblSurgeryCharge.
                     Total_ICU_Charge += dtTemp.Rows(0)("AMT")

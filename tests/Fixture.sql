@@ -16,9 +16,9 @@ INSERT INTO SCHEME VALUES ('TSC1', 'Test Scheme');
 INSERT INTO ROOMRATE VALUES ('TRD1', 'TRC1', '', 'T01', 1000), ('TRD2', 'TRC1', '', 'T01', 200), ('TRD1', 'TRC1', 'TSC1', 'T01', 800),
   ('TRD3', 'TRC2', '', 'T01', 5000), ('TRD1', 'TRC2', '', 'T01', 3000), ('TRD2', 'TRC2', '', 'T01', 500);
 INSERT INTO IPADMISSION VALUES ('TIP00', 'TP000002', 'T01', 'TRC2', '2026-01-01', '2026-01-05'), ('TIP01', 'TP000002', 'T01', 'TRC1', '2026-02-01', NULL);
-INSERT INTO SURGERY VALUES ('TS01', 'Test Surgery A'), ('TS02', 'Test Surgery B');
+INSERT INTO SURGERY VALUES ('TS01', 'Test Surgery A'), ('TS02', 'Test Surgery B'), ('TS03', 'Test Far Surgery');
 INSERT INTO SURGERYRATE VALUES ('TS01', 'TRC1', '', 'T01', 10000), ('TS01', 'TRC1', 'TSC1', 'T01', 8000), ('TS01', 'TRC2', '', 'T01', 15000),
-  ('TS02', 'TRC1', '', 'T01', 6000);
+  ('TS02', 'TRC1', '', 'T01', 6000), ('TS03', 'TRC1', '', 'T02', 7000);
 INSERT INTO THEATRERATE VALUES ('TS01', 'TRC1', '', 2000), ('TS01', 'TRC1', 'TSC1', 1500);
 INSERT INTO ANAESTHESIA VALUES ('TA1', 'Test General'), ('TA2', 'Test Spinal');
 INSERT INTO ANAESTHESIARATE VALUES ('TA1', 'TRC1', '', 3000, 0), ('TA2', 'TRC1', '', 0, 10), ('TA1', 'TRC1', 'TSC1', 2500, 0), ('TA1', 'TRC2', '', 4000, 0);

@@ -171,6 +171,13 @@ Public Class JobTests
         Return b
     End Function
 
+    ''' <summary>Adds TS03, which has no rate in the test hospital, as the second surgery row.</summary>
+    Private Shared Sub AddUnpricedSurgery(ByVal b As Browser)
+        Dim row As Dictionary(Of String, String) = SurgeryRow("rptSurgery$ctl02$", "21/12/2026")
+        row("rptSurgery$ctl02$hidSurgery") = "TS03"
+        b.Post(row, "rptSurgery$ctl02$imgAdd")
+    End Sub
+
     <Fact>
     Public Sub RecalculateForScheme()
         Dim b As Browser = WithDetails("TP000001")
@@ -181,6 +188,10 @@ Public Class JobTests
         Assert.Equal("450.00", b.Text("lblInvestigation"))
         Assert.Equal("2000.00", b.Text("lblRoom"))
         Assert.Equal("TSC1", b.Value("hidSchCode"))
+        ' TS03 is priced at 0; its row keeps the scheme's anaesthesia (2500).
+        AddUnpricedSurgery(b)
+        b.Post(Nothing, eventTarget:="btnReClculate")
+        Assert.Equal("14500.00", b.Text("lblSurgery"))
         b.Post(Fields("hidRooCatCode", ""), eventTarget:="btnReClculate")
         Assert.Contains("Please select any room category", b.Scripts())
     End Sub
@@ -192,6 +203,10 @@ Public Class JobTests
         Assert.Equal("19000.00", b.Text("lblSurgery"))
         Assert.Equal("0.00", b.Text("lblThatreCharge"))
         Assert.Equal("700.00", b.Text("lblInvestigation"))
+        ' TS03 is priced at 0 in Test Suite; its row keeps the anaesthesia there (4000).
+        AddUnpricedSurgery(b)
+        b.Post(Fields("hidRooCatCode", "TRC2"), eventTarget:="btnRoomCalc")
+        Assert.Equal("23000.00", b.Text("lblSurgery"))
     End Sub
 
     <Fact>
@@ -331,6 +346,8 @@ Public Class JobTests
         Assert.DoesNotContain("TRC2", rooms)
         Dim surgeries As String = b.PageMethod("Assessment.aspx/LoadAjax", "{""paramData"":{""Type"":""Surgery"",""sFilter"":""test surgery a"",""sRoomCatCode"":""TRC1"",""SchemCode"":""TSC1""}}")
         Assert.Contains("'TS01','8000','TRC1','1500'", surgeries)
+        ' A surgery with no rate in this hospital is listed at 0.
+        Assert.Contains("'TS03','0','TRC1','0'", b.PageMethod("Assessment.aspx/LoadAjax", "{""paramData"":{""Type"":""Surgery"",""sFilter"":""far surgery"",""sRoomCatCode"":""TRC1"",""SchemCode"":""TSC1""}}"))
         Assert.Contains("No Data Found", b.PageMethod("Assessment.aspx/LoadAjax", "{""paramData"":{""Type"":""Company"",""sFilter"":""zzz""}}"))
         Assert.Contains("Session Expired", New Browser(Nothing).PageMethod("Assessment.aspx/LoadAjax", "{""paramData"":{""Type"":""Room"",""sFilter"":""a""}}"))
     End Sub
