@@ -214,7 +214,7 @@ Partial Public Class PAssessment_Assessment
         Try
             Dim dtTempCo As DataTable = objAssBll.GetPatientCompanyDetails(ptNo)
             ' An empty result clears both hidden company fields.
-            If Not IsNothing(dtTempCo) And dtTempCo.Rows.Count > 0 Then
+            If Not IsNothing(dtTempCo) AndAlso dtTempCo.Rows.Count > 0 Then
                 Me.hdnCompanyName.Value = dtTempCo.Rows(0).Item("CUC_NAME")
                 Me.hdnCompanyCode.Value = dtTempCo.Rows(0).Item("CU_CODE")
             Else

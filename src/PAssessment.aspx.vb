@@ -23,7 +23,11 @@ Partial Class PAssessment_Assessment
         hdnCompanyCode.Value = ""
         txtCompanyName.Value = ""
         hidCompanyCode.Value = ""
-        SearchPatient()
+        If Not SearchPatient() Then
+            lblPevEstimate.InnerText = "0.00"
+            lblCollectedAdv.InnerText = "0.00"
+            Exit Sub
+        End If
         If txtPatientID.Value.Trim.Length > 0 Then
             Dim pBll As New PatientBLL
             strPtNo = pBll.PatientNumberConvert(txtPatientID.Value.Trim())
@@ -158,6 +162,8 @@ Partial Class PAssessment_Assessment
             BindInsurance()
             Return True
         Catch ex As System.Exception
+            _genfun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Warning','Failed to search patient.');", True)
             Return False
         End Try
     End Function
@@ -302,6 +308,8 @@ Partial Class PAssessment_Assessment
             Call total()
             Return True
         Catch ex As Exception
+            _genfun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Warning','Failed to calculate room total.');", True)
             Return False
         End Try
     End Function
@@ -398,7 +406,7 @@ Partial Class PAssessment_Assessment
                 Exit Sub
             End If
             hidSchCode.Value = hidSchemeCode.Value.Trim()
-            RunScript("$('#btnInsurence').attr('diasbled','diasbled');", False)
+            RunScript("$('#btnInsurence').attr('disabled','disabled');", False)
             RunScript("$(this).attr('data-calculate','Y');", False)
             chkCash.Focus()
             RunScript("ShowError('Info','Recalculated ');", True)

@@ -26,11 +26,10 @@ Partial Public Class PAssessment_Assessment
         Dim gen As New GenFunction
         Dim dt As New DataTable
 
-        ' The session must hold HoCode. This read sits outside the Try, so a missing value is not
-        ' logged or reported by the handler below.
-        Dim hoCode As String = Session("HoCode").ToString().Trim()
-
         Try
+            ' The session must hold HoCode; a missing value is logged and reported by the handler
+            ' below.
+            Dim hoCode As String = Session("HoCode").ToString().Trim()
 
             ' The two scheme fields must match before saving. When they differ, the user is sent
             ' back to recalculate, so amounts are never stored against a scheme they were not
@@ -67,7 +66,7 @@ Partial Public Class PAssessment_Assessment
 
                     txtAdmissionDate.Attributes.Add("class", "Mandatory")
                     txtAdmissionDate.Focus()
-
+                    Return False
                 End If
             End If
 
@@ -168,7 +167,7 @@ dwe:
             End If
             If hidIpNo.Value.Trim().Length > 0 Then
                 Assessmentdto.Ip_No = hidIpNo.Value.Trim()
-            Else
+            ElseIf IsNothing(Assessmentdto.Ip_No) Then
                 Assessmentdto.Ip_No = ""
             End If
 

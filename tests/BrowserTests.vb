@@ -142,6 +142,7 @@ Public Class BrowserTests
     <Fact>
     Public Sub SaveWithoutAdmissionReasonWarns()
         OpenWithPatient()
+        Element("#txtAdmissionDate", "value", "22/12/2026")
         ClickAndWait("#btnSave")
         WaitFor("$('#divMessage').text().indexOf('Enter admission reason.') >= 0")
         Assert.Equal("", Js("return $('#lblAssessmentCode').text().trim();"))

@@ -43,7 +43,7 @@ Public Class JobTests
     <Fact>
     Public Sub OpenWithPatientRoomCategoryAndFlag()
         Dim b As New Browser()
-        b.Open("Assessment.aspx?DoCode=TD01&pt_no=tp000001&RomCat=TRC1&RomCatName=Test%20Ward&Flag=New&Cmodule=WE")
+        b.Open("Assessment.aspx?DoCode=TD01&pt_no=tp000001&RomCat=TRC1&RomCatName=Test%20Ward&Flag=New&Cmodule=WE&IpNo=TIP09")
         Assert.Equal("Test Plain", b.Text("lblName"))
         Assert.Matches("<input[^>]*id=""txtPatientID""[^>]*disabled=""disabled""", b.Html)
         Assert.Equal("TRC1", b.Value("hidRooCatCode"))
@@ -51,8 +51,10 @@ Public Class JobTests
         Assert.Contains("$('#liTab2').hide();", b.Scripts())
         Assert.Contains("$('.clsHideRates').hide();", b.Scripts())
         ' With Flag=New the estimate is not asked for.
-        b.Post(Fields("hidAdmissReasonCode", "TR1", "txtEstimatedAmt", ""), "btnTempSave")
+        b.Post(Fields("hidAdmissReasonCode", "TR1", "txtEstimatedAmt", "", "txtAdmissionDate", "22/12/2026"), "btnTempSave")
         Assert.Equal("/PAssessment/DoctorAssessment.aspx?pt_no=TP000001&Cmodule=WE&IpNo=&DoCode=TD01&AdmitDate=&DataMode=SaveProcess", b.Location)
+        ' The patient has no admission of its own, so the IP number the page was opened with is stored.
+        Assert.Equal(1L, TestData.Scalar("SELECT COUNT(*) FROM PATASSESSMENT WHERE PT_NO = 'TP000001' AND IP_NO = 'TIP09'"))
     End Sub
 
     <Fact>
@@ -243,6 +245,7 @@ Public Class JobTests
         Dim b As Browser = WithRooms("TP000001")
         For Each mistake In {Tuple.Create("txtPatientID", "", "Enter patient id."), Tuple.Create("hidRooCatCode", "", "Enter room category."),
                              Tuple.Create("hidDoctorCode", "", "Enter doctor."), Tuple.Create("hidAdmissReasonCode", "", "Enter admission reason."),
+                             Tuple.Create("txtAdmissionDate", "", "Expected admission date cannot be blank "),
                              Tuple.Create("txtEstimatedAmt", "", "Must enter an estimate amount "),
                              Tuple.Create("txtEstimatedAmt", "100", "Estimated amount must be greater than total amount ")}
             Dim changes As Dictionary(Of String, String) = SaveFields("20000")
