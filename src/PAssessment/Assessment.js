@@ -110,7 +110,8 @@ function showLookup(box, lookup) {
         type: 'POST', url: 'Assessment.aspx/LoadAjax', contentType: 'application/json; charset=utf-8', dataType: 'json',
         data: JSON.stringify({ paramData: paramData }),
         success: function (answer) {
-            if (lookupBox !== box) return;
+            // An answer to older text (a slow one, or one after a pick) opens no list.
+            if (lookupBox !== box || $(box).val() !== paramData.sFilter) return;
             var list = $('#divLookup');
             if (!list.length) {
                 list = $('<div id="divLookup" style="position: absolute; z-index: 900; max-height: 250px; overflow: auto; background: #fff; border: 1px solid #888;"></div>').appendTo('body');
