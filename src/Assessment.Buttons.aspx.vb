@@ -39,7 +39,6 @@ Partial Class PAssessment_Assessment
 
             Dim tempPAn As DataTable = Nothing
             Dim paBLL As New PAssessmentBLL
-            tempPAn = New DataTable
             tempPAn = paBLL.GetPreAssDetaisl(txtPatientID.Value.Trim(), "")
             If tempPAn.Rows.Count > 0 Then
                 lblPevEstimate.InnerText = FormatNumber(tempPAn.Rows(0)("PAN_ESTAMOUNT").ToString.Trim(), decimalCount, , , TriState.False)
@@ -58,8 +57,6 @@ Partial Class PAssessment_Assessment
     Protected Sub btRoomDet_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btRoomDet.ServerClick
         Dim paBLL As New PAssessmentBLL
         Dim PAssDto As New PAssessmentDto
-        Dim pBll As New PatientBLL
-        Dim tempRoomDet As New DataTable
         Dim cri As New Criteria
         Try
             _genfun.CheckSession()
@@ -96,7 +93,6 @@ Partial Class PAssessment_Assessment
 
     Private Function SearchPatient(Optional ByVal _ptno As String = "") As Boolean
         Dim paBLL As New PAssessmentBLL
-        Dim PAssDto As New PAssessmentDto
         Dim pBll As New PatientBLL
         Dim cri As New Criteria
         Dim dtPtType As New DataTable
@@ -326,14 +322,11 @@ Partial Class PAssessment_Assessment
 
     Protected Sub btnPatientBillsHistory_Click(sender As Object, e As EventArgs) Handles btnPatientBillsHistory.Click
         Dim paBLL As New PAssessmentBLL
-        Dim baBLL As New MenuBLL
         Dim objGenFun As New GenFunction
         Dim urlQueryStr As String = ""
         Dim pathStr As String = ""
         Dim pBll As New PatientBLL
         _genfun.CheckSession()
-        Dim strPolicyFrom As String = ""
-        Dim _dtPtBill As New DataTable
         If txtPatientID.Value.Trim.Length > 0 Then
             pathStr = pBll.PatientNumberConvert(txtPatientID.Value.Trim())
             urlQueryStr = paBLL.GetBillHistoryUrl(Session("HoCode"))
@@ -378,11 +371,6 @@ Partial Class PAssessment_Assessment
     End Sub
 
     Protected Sub btnReClculate_ServerClick(sender As Object, e As EventArgs) Handles btnReClculate.ServerClick
-        Dim paBLL As New PAssessmentBLL
-        Dim PAssDto As New PAssessmentDto
-        Dim pBll As New PatientBLL
-        Dim tempRoomDet As New DataTable
-        Dim cri As New Criteria
         Try
             _genfun.CheckSession()
             If (hidRooCatCode.Value.Trim.Length <= 0) Then

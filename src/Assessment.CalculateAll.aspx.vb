@@ -32,7 +32,6 @@ Partial Class PAssessment_Assessment
     Private Function ReCalculateRooms() As Boolean
         Dim dtAssRoomDet As New DataTable
         Dim dtRoomList As DataTable
-        Dim dtAssessmentDet As New DataTable
         Dim objtAss As New PAssessmentBLL
         dtRoomList = New DataTable
         Try
@@ -42,24 +41,24 @@ Partial Class PAssessment_Assessment
             dtRoomList.Columns.Add("AssessmentRoomRate")
             Dim drowRoom As DataRow
             Dim drowArray() As DataRow
-            Dim lbl As Object
-            Dim noofBed As String
+            Dim itm As Object
+            Dim noOfDays As String
             Me.lblRoom.InnerText = "0.00"
             dtAssRoomDet = objtAss.GetRoomDet("", Me.hidRooCatCode.Value.Trim, Me.hidSchemeCode.Value.Trim, Session("HoCode").ToString.Trim())
             If Me.rptRoomDet.Items.Count > 0 Then
-                For Each lbl In Me.rptRoomDet.Items
+                For Each itm In Me.rptRoomDet.Items
                     drowRoom = dtRoomList.NewRow
                     ' FilterLiteral doubles any single quote so the posted code stays inside the
                     ' quoted literal of the DataTable.Select filter. A room code missing from the
                     ' rate table keeps its row with a rate of 0 and adds nothing to the total.
-                    drowArray = dtAssRoomDet.Select("AssessmentRoomCode='" & FilterLiteral(CType(lbl.FindControl("hidRoomDet"), HtmlInputHidden).Value.Trim) & "'")
+                    drowArray = dtAssRoomDet.Select("AssessmentRoomCode='" & FilterLiteral(CType(itm.FindControl("hidRoomDet"), HtmlInputHidden).Value.Trim) & "'")
                     If drowArray.Length > 0 Then
                         drowRoom("AssessmentRoomRate") = Val(drowArray(0).Item("AssessmentRoomRate").ToString.Trim)
-                        noofBed = IIf(CType(lbl.FindControl("txtDays"), HtmlInputText).Value.Trim = "", "0", CType(lbl.FindControl("txtDays"), HtmlInputText).Value.Trim)
+                        noOfDays = IIf(CType(itm.FindControl("txtDays"), HtmlInputText).Value.Trim = "", "0", CType(itm.FindControl("txtDays"), HtmlInputText).Value.Trim)
                         ' Adds rate × days to the running total, for example 1500 × 3 = 4500.00. A
                         ' blank days box counts as 0, but non-numeric text makes CDbl throw and
                         ' the whole recalculation returns False.
-                        Me.lblRoom.InnerText = Val(Me.lblRoom.InnerText.Trim) + (Val(drowArray(0).Item("AssessmentRoomRate").ToString.Trim) * Val(CDbl(noofBed.Trim)))
+                        Me.lblRoom.InnerText = Val(Me.lblRoom.InnerText.Trim) + (Val(drowArray(0).Item("AssessmentRoomRate").ToString.Trim) * Val(CDbl(noOfDays.Trim)))
                         ' The running total is re-read with Val on the next row, and Val stops at
                         ' the first comma. That is why digit grouping is turned off here:
                         ' "12,500.00" would read back as 12.
@@ -67,9 +66,9 @@ Partial Class PAssessment_Assessment
                     Else
                         drowRoom("AssessmentRoomRate") = 0
                     End If
-                    drowRoom("AssessmentRoomDet") = CType(lbl.FindControl("lblRoomDet"), HtmlGenericControl).InnerText.Trim
-                    drowRoom("AssessmentRoomCode") = CType(lbl.FindControl("hidRoomDet"), HtmlInputHidden).Value.Trim
-                    drowRoom("AssessmentRoomDays") = CType(lbl.FindControl("txtDays"), HtmlInputText).Value.Trim
+                    drowRoom("AssessmentRoomDet") = CType(itm.FindControl("lblRoomDet"), HtmlGenericControl).InnerText.Trim
+                    drowRoom("AssessmentRoomCode") = CType(itm.FindControl("hidRoomDet"), HtmlInputHidden).Value.Trim
+                    drowRoom("AssessmentRoomDays") = CType(itm.FindControl("txtDays"), HtmlInputText).Value.Trim
                     dtRoomList.Rows.Add(drowRoom)
                     dtRoomList.AcceptChanges()
                 Next
@@ -115,16 +114,15 @@ Partial Class PAssessment_Assessment
                 Dim roomNo As Integer = 0
                 For Each roomType As Object In dtAssRoomTypeTbl.Rows
                     Dim assRecalculation As AssessmentRecalculateReferenceDto = New AssessmentRecalculateReferenceDto
-                    Dim gnfun As New GenFunction
                     Dim hidSurgery As HtmlInputHidden
                     Dim hidAnesthesia As HtmlInputHidden
-                    Dim totalAmount As Double = Decimal.Zero
+                    Dim totalAmount As Double = 0
                     Try
-                        Dim roomTypeAmt As Double
+                        Dim theatreAmt As Double
                         For Each item As Object In Me.rptSurgery.Items
                             hidSurgery = CType(item.FindControl("hidSurgery"), HtmlInputHidden)
                             hidAnesthesia = CType(item.FindControl("hidAnesthesia"), HtmlInputHidden)
-                            Dim dtAssSurgeryAmtTbl As DataTable = objtAss.GetSurgeryAmt(hidSurgery.Value.Trim.ToString, roomType("RC_CODE"), Me.hidSchCode.Value.Trim(), CStr(HttpContext.Current.Session("HoCode")))
+                            Dim dtAssSurgeryAmtTbl As DataTable = objtAss.GetSurgeryAmt(hidSurgery.Value.Trim, roomType("RC_CODE"), Me.hidSchCode.Value.Trim(), CStr(HttpContext.Current.Session("HoCode")))
                             If dtAssSurgeryAmtTbl.Rows.Count > 0 Then
                                 ' A null surgery amount adds nothing, and neither does a surgery
                                 ' with no rate row for this category.
@@ -132,15 +130,15 @@ Partial Class PAssessment_Assessment
                                     totalAmount += dtAssSurgeryAmtTbl.Rows(0).Item("AMT")
                                 End If
                             End If
-                            Dim dtAssAntisThesiaAmtTbl As DataTable
-                            dtAssAntisThesiaAmtTbl = objtAss.GetAnesthesiaTYpe("", hidSurgery.Value.Trim.ToString, roomType("RC_CODE"), "")
-                            If dtAssAntisThesiaAmtTbl.Select("AN_CODE='" & FilterLiteral(hidAnesthesia.Value.Trim) & "'").Count > 0 Then
+                            Dim dtAssAnesthesiaAmtTbl As DataTable
+                            dtAssAnesthesiaAmtTbl = objtAss.GetAnesthesiaTYpe("", hidSurgery.Value.Trim, roomType("RC_CODE"), "")
+                            If dtAssAnesthesiaAmtTbl.Select("AN_CODE='" & FilterLiteral(hidAnesthesia.Value.Trim) & "'").Count > 0 Then
                                 ' Uses the anaesthesia PercentAmount when it is above zero,
                                 ' otherwise the flat AMT. Only the first matching row counts.
-                                totalAmount += IIf(Val((dtAssAntisThesiaAmtTbl.Select("AN_CODE='" & FilterLiteral(hidAnesthesia.Value.Trim) & "'").CopyToDataTable.Rows(0).Item("PercentAmount"))) > 0, Val((dtAssAntisThesiaAmtTbl.Select("AN_CODE='" & FilterLiteral(hidAnesthesia.Value.Trim) & "'").CopyToDataTable.Rows(0).Item("PercentAmount"))), Val((dtAssAntisThesiaAmtTbl.Select("AN_CODE='" & FilterLiteral(hidAnesthesia.Value.Trim) & "'").CopyToDataTable.Rows(0).Item("AMT"))))
+                                totalAmount += IIf(Val((dtAssAnesthesiaAmtTbl.Select("AN_CODE='" & FilterLiteral(hidAnesthesia.Value.Trim) & "'").CopyToDataTable.Rows(0).Item("PercentAmount"))) > 0, Val((dtAssAnesthesiaAmtTbl.Select("AN_CODE='" & FilterLiteral(hidAnesthesia.Value.Trim) & "'").CopyToDataTable.Rows(0).Item("PercentAmount"))), Val((dtAssAnesthesiaAmtTbl.Select("AN_CODE='" & FilterLiteral(hidAnesthesia.Value.Trim) & "'").CopyToDataTable.Rows(0).Item("AMT"))))
                             End If
-                            roomTypeAmt = objtAss.GetThatreAmount(hidSurgery.Value.Trim.ToString, roomType("RC_CODE"), Me.hidSchCode.Value.Trim())
-                            totalAmount = totalAmount + roomTypeAmt
+                            theatreAmt = objtAss.GetThatreAmount(hidSurgery.Value.Trim, roomType("RC_CODE"), Me.hidSchCode.Value.Trim())
+                            totalAmount = totalAmount + theatreAmt
                         Next
 
                     Catch ex As Exception

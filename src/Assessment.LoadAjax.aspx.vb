@@ -26,13 +26,11 @@ Partial Class PAssessment_Assessment
         Dim StrRetValue As String
 
         Dim objPAdmission As New PAssessmentBLL()
-        Dim objInsCmp As New InvestigationBLL()
         Dim objInsurance As New InsuranceBLL()
         Dim objDs As New DataTable
         Dim strBuildHTML As New StringBuilder
-        strBuildHTML.Append("")
         Dim objRow As DataRow
-        Dim dtAmbul As DataTable
+        Dim dtSurgeryAmt As DataTable
         Dim dr As DataRow
         Dim strLstResult As String
         Dim decValue As Double
@@ -45,7 +43,6 @@ Partial Class PAssessment_Assessment
         Dim objDia As PAssessmentBLL
         Dim objDiaRow As DataRow
         Dim objIPSurgeryRequestBLL As IPSurgeryRequestBLL
-        Dim objIPSurgeryRequestBLLSr As IPSurgeryRequestBLL
         Dim dr2 As DataRow
         Dim rowCnt As Integer
         Dim dr1 As DataRow
@@ -163,21 +160,17 @@ Partial Class PAssessment_Assessment
                             strBuildHTML.AppendLine("<Ul>")
 
                             For Each drSurg As DataRow In objDs.Rows
-                                dtAmbul = New DataTable
                                 ' Looks up the rate for the selected scheme first.
-                                dtAmbul = objPAdmission.GetSurgeryAmt(drSurg("SR_CODE").ToString, drSurg("RC_CODE").ToString, paramData("SchemCode"), HttpContext.Current.Session("HoCode"))
+                                dtSurgeryAmt = objPAdmission.GetSurgeryAmt(drSurg("SR_CODE").ToString, drSurg("RC_CODE").ToString, paramData("SchemCode"), HttpContext.Current.Session("HoCode"))
                                 ' If the scheme has no rate row, the rate is fetched again with an
                                 ' empty scheme code.
-                                If dtAmbul.Rows.Count <= 0 Then
-                                    dtAmbul = Nothing
-                                    dtAmbul = objPAdmission.GetSurgeryAmt(drSurg("SR_CODE").ToString, drSurg("RC_CODE").ToString, "", HttpContext.Current.Session("HoCode"))
+                                If dtSurgeryAmt.Rows.Count <= 0 Then
+                                    dtSurgeryAmt = objPAdmission.GetSurgeryAmt(drSurg("SR_CODE").ToString, drSurg("RC_CODE").ToString, "", HttpContext.Current.Session("HoCode"))
                                 End If
                                 ' A surgery without a rate row in this hospital is listed at 0.
-                                If dtAmbul.Rows.Count <= 0 Then dtAmbul.Rows.Add(0)
-                                decValue = 0.0
+                                If dtSurgeryAmt.Rows.Count <= 0 Then dtSurgeryAmt.Rows.Add(0)
                                 decValue = objPAdmission.GetThatreAmount(drSurg("SR_CODE").ToString, drSurg("RC_CODE").ToString, paramData("SchemCode"))
 
-                                strLstResult = ""
                                 ' The label sent to InsertSurgery has no space before the bracket
                                 ' and gains one trailing space after Trim. The highlighted text
                                 ' uses " (" instead, so the two strings are built separately.
@@ -186,7 +179,7 @@ Partial Class PAssessment_Assessment
                                 ' The amount goes through Val, so a non-numeric AMT becomes 0. The
                                 ' amount and the theatre value are written as numbers, not through
                                 ' JsArg.
-                                strBuildHTML.AppendLine("<li><a href=""javascript:InsertSurgery('" + JsArg(strLstResult.Trim + " ") + "','" + JsArg(drSurg("SR_CODE")) + "','" & Val(dtAmbul.Rows(0)("AMT").ToString) & "','" + JsArg(drSurg("RC_CODE")) + "','" & decValue & "');"">" + HighlightMatch(drSurg("SRC_DESC").ToString + " (" + drSurg("ROOMCATEGORY").ToString & ") ", paramData("sFilter")) & "</a></li>")
+                                strBuildHTML.AppendLine("<li><a href=""javascript:InsertSurgery('" + JsArg(strLstResult.Trim + " ") + "','" + JsArg(drSurg("SR_CODE")) + "','" & Val(dtSurgeryAmt.Rows(0)("AMT").ToString) & "','" + JsArg(drSurg("RC_CODE")) + "','" & decValue & "');"">" + HighlightMatch(drSurg("SRC_DESC").ToString + " (" + drSurg("ROOMCATEGORY").ToString & ") ", paramData("sFilter")) & "</a></li>")
                             Next
                             strBuildHTML.AppendLine("</Ul>")
                         Else
@@ -241,7 +234,6 @@ Partial Class PAssessment_Assessment
                         If objDs.Rows.Count > 0 Then
                             strBuildHTML.AppendLine("<Ul>")
                             For Each objPL In objDs.Rows
-                                decAmt = 0.0
                                 ' Implicit conversion of the trimmed rate text to Double. Text
                                 ' that does not parse throws, and the whole call then returns
                                 ' "Error Happens".
@@ -337,7 +329,6 @@ Partial Class PAssessment_Assessment
                     ' Found" branch is never reached. The two-letter codes are what
                     ' InsertAssReason receives.
                     Case "Assessment"
-                        objIPSurgeryRequestBLLSr = New IPSurgeryRequestBLL
                         ' objDs is still the empty table created at the top of the method, so
                         ' these columns can be added to it here.
                         objDs.Columns.Add("Ass_CODE")

@@ -31,7 +31,7 @@ Partial Class PAssessment_Assessment
                 dtReportSurgery.Columns.Add("AnesthAmount")
                 dtReportSurgery.Columns.Add("TheatAMount")
                 dtReportSurgery.Columns.Add("BalenceAmount")
-                Dim TaterAmount As Double = 0.0
+                Dim TheatreAmount As Double = 0.0
                 Dim AnisthesiaAmount As Double = 0.0
                 Dim BalenceAmount As Double = 0.0
                 For Each Pdto As AssessmentSurgeryDto In pList
@@ -48,7 +48,7 @@ Partial Class PAssessment_Assessment
                     row("DoCode") = Pdto.SurgenCode
                     row("TotalAmount") = Format(Pdto.TotalAmount, "0.00")
                     row("TheatAMount") = Format(Pdto.TheatreCharge, "0.00")
-                    TaterAmount = TaterAmount + Pdto.TheatreCharge
+                    TheatreAmount = TheatreAmount + Pdto.TheatreCharge
                     row("AnesthAmount") = Format(Pdto.AnesthesiaCharge, "0.00")
                     AnisthesiaAmount = AnisthesiaAmount + Pdto.AnesthesiaCharge
 
@@ -61,7 +61,7 @@ Partial Class PAssessment_Assessment
                 rptSurgery.DataSource = dtReportSurgery
                 rptSurgery.DataBind()
                 LblAnesthesiaAmount.InnerText = Format(AnisthesiaAmount, "0.00")
-                lblThatreCharge.InnerText = Format(TaterAmount, "0.00")
+                lblThatreCharge.InnerText = Format(TheatreAmount, "0.00")
                 lblSurgeryCharge.InnerText = Format(BalenceAmount, "0.00")
                 Dim TotalAmt As Double = 0.0
                 hidSurgeryCode.Value = ""
@@ -166,7 +166,7 @@ Partial Class PAssessment_Assessment
             Dim DtSurgeryCharge As Date
             Dim Surgery As Double = 0.0
             Dim AnisthesiaAmount As Double = 0.0
-            Dim TaterAmount As Double = 0.0
+            Dim TheatreAmount As Double = 0.0
             Dim BalanceAmount As Double = 0.0
 
             For Each dtrow As Object In rptSurgery.Items
@@ -178,8 +178,6 @@ Partial Class PAssessment_Assessment
                 Dim lblAnathesia As HtmlGenericControl = dtrow.FindControl("lblAnesthesia")
                 Dim hidAnathesia As HtmlInputHidden = dtrow.FindControl("hidAnesthesia")
                 Dim lblTotalAmt As HtmlGenericControl = dtrow.FindControl("lblTotalAmt")
-                Dim AnathesiaTypeCode As String
-                AnathesiaTypeCode = lblAnathesia.InnerText
                 Amt = Val(CType(dtrow.FindControl("hidBalenceAmount"), HtmlInputHidden).Value.Trim)
 
                 Dim AAmt As Double = 0.0
@@ -200,7 +198,7 @@ Partial Class PAssessment_Assessment
                 Dim TAAmt As Double = 0.0
                 TAAmt = Val(CType(dtrow.FindControl("hidThaterCharge"), HtmlInputHidden).Value.Trim)
                 row("TheatAMount") = TAAmt
-                TaterAmount = TaterAmount + TAAmt
+                TheatreAmount = TheatreAmount + TAAmt
                 row("BalenceAmount") = Amt
                 BalanceAmount = BalanceAmount + Amt
 
@@ -208,7 +206,7 @@ Partial Class PAssessment_Assessment
                 If tamt > 0 Then
                     row("TotalAmount") = tamt
                 Else
-                    row("TotalAmount") = CType(dtrow.FindControl("lblTotalAmt"), HtmlGenericControl).InnerText
+                    row("TotalAmount") = lblTotalAmt.InnerText
                 End If
 
                 row("SurRmCode") = hidSurRomCatCode.Value.Trim
@@ -224,7 +222,7 @@ Partial Class PAssessment_Assessment
             lblSurgery.InnerText = Surgery
             lblSurgery.InnerText = Format(Val(lblSurgery.InnerText.Trim), "0.00")
             LblAnesthesiaAmount.InnerText = Format(Val(AnisthesiaAmount), "0.00")
-            lblThatreCharge.InnerText = Format(Val(TaterAmount), "0.00")
+            lblThatreCharge.InnerText = Format(Val(TheatreAmount), "0.00")
             lblSurgeryCharge.InnerText = Format(Val(BalanceAmount), "0.00")
 
             dt.AcceptChanges()
@@ -250,13 +248,12 @@ Partial Class PAssessment_Assessment
                 Amt = 0.0
                 Dim lblInvestigation As HtmlGenericControl = dtrow.FindControl("lblInvestigation")
                 Dim hidInvestigation As HtmlInputHidden = dtrow.FindControl("hidInvestigation")
-                Dim lblRate As HtmlGenericControl = dtrow.FindControl("lblRate")
 
-                Amt = _PAssessmentBLL.GetInvestigationAmt(CType(hidInvestigation, HtmlInputHidden).Value.Trim, hidRooCatCode.Value.Trim)
+                Amt = _PAssessmentBLL.GetInvestigationAmt(hidInvestigation.Value.Trim, hidRooCatCode.Value.Trim)
                 Dim row As DataRow = Nothing
                 row = dt.NewRow
-                row("InvestigationCode") = CType(hidInvestigation, HtmlInputHidden).Value.Trim
-                row("InvestigationDesc") = CType(lblInvestigation, HtmlGenericControl).InnerText.Trim
+                row("InvestigationCode") = hidInvestigation.Value.Trim
+                row("InvestigationDesc") = lblInvestigation.InnerText.Trim
                 row("TotalAmount") = Amt
                 dt.Rows.Add(row)
             Next

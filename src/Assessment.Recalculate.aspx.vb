@@ -27,7 +27,6 @@ Partial Public Class PAssessment_Assessment
         Dim objGeneral As New GenFunction
         Dim drSurgery As DataRow
         Try
-            ReCalculateSurgery = Nothing
             ReCalculateSurgery = False
 
             ' These columns are added without a type, so every value in the row is stored as a
@@ -80,7 +79,6 @@ Partial Public Class PAssessment_Assessment
                         ' When the scheme gives no row or a zero amount, the rate without a scheme
                         ' is used instead.
                         If (dtSurAmount.Rows.Count <= 0) OrElse (dtSurAmount.Rows(0)("AMT") = 0) Then
-                            dtSurAmount = Nothing
                             dtSurAmount = objAssBll.GetSurgeryAmt(strSurCode.Trim, strSurRoomCode.Trim, "", Session("HoCode"))
                         End If
                     Else
@@ -105,7 +103,6 @@ Partial Public Class PAssessment_Assessment
                     'add doc name & doc code
                     drSurgery("DocName") = CType(itm.FindControl("HidDocName"), HtmlInputHidden).Value
                     drSurgery("DoCode") = CType(itm.FindControl("HidDocCode"), HtmlInputHidden).Value
-                    dblAnesthAmount = 0
                     If Me.hidSchemeCode.Value.Trim.Length > 0 Then
                         Dim dtAnesthSchemeRate As New DataTable
                         ' This lookup uses the page-level room category in hidRooCatCode and the
@@ -153,12 +150,12 @@ Partial Public Class PAssessment_Assessment
                     drSurgery("AnesthAmount") = dblAnesthAmount
                     AnathesiaTotal += dblAnesthAmount
 
-                    Dim dblThreatAmt As Double = 0
+                    Dim dblTheatreAmt As Double = 0
                     ' The scheme code is passed even when it is empty.
-                    dblThreatAmt = objAssBll.GetThatreAmount(CType(itm.FindControl("hidSurgery"), HtmlInputHidden).Value.Trim, strSurRoomCode.Trim, Me.hidSchemeCode.Value.Trim)
+                    dblTheatreAmt = objAssBll.GetThatreAmount(CType(itm.FindControl("hidSurgery"), HtmlInputHidden).Value.Trim, strSurRoomCode.Trim, Me.hidSchemeCode.Value.Trim)
 
-                    drSurgery("TheatAMount") = dblThreatAmt
-                    TheatreTotal += dblThreatAmt
+                    drSurgery("TheatAMount") = dblTheatreAmt
+                    TheatreTotal += dblTheatreAmt
 
                     ' This reads the first row of whichever surgery lookup ran last.
                     drSurgery("BalenceAmount") = dtSurAmount.Rows(0)("AMT")
@@ -167,7 +164,7 @@ Partial Public Class PAssessment_Assessment
 
                     ' For example, anaesthesia 1500 plus surgery 8000 plus theatre 2000 gives
                     ' 11500.
-                    Dim total = dblAnesthAmount + dtSurAmount.Rows(0)("AMT") + dblThreatAmt
+                    Dim total = dblAnesthAmount + dtSurAmount.Rows(0)("AMT") + dblTheatreAmt
                     ' When the sum is zero or less, the total already shown in the row label is
                     ' kept.
                     If total > 0 Then

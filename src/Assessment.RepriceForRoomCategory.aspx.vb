@@ -45,12 +45,11 @@ Partial Public Class PAssessment_Assessment
         Dim ExptDate As HtmlGenericControl
         Dim AnesthesiaAmount As Double
         Dim ThatreAmount As Double
-        Dim TotalAmount_ As Object
         Dim dtAnesthesiaTemp As DataTable
         Dim dtAnesthesiaTypeTemp As DataTable
 
         Try
-            Dim Total_ICU_Charge As Double
+            Dim Total_Surgery_Charge As Double
             ' This total is a Long, so each row total is rounded to a whole number when added. The
             ' anaesthesia, theatre and surgery totals are Doubles and keep their decimals.
             Dim totalAmt As Long = 0
@@ -59,7 +58,7 @@ Partial Public Class PAssessment_Assessment
             If rptSurgery.Items.Count > 0 Then
                 TotalAnesthesiaAmount = 0
                 Total_Theatre_Charge = 0
-                Total_ICU_Charge = 0
+                Total_Surgery_Charge = 0
                 For Each rItem As Object In rptSurgery.Items
                     dRow = Surgerydt.NewRow()
                     SurgeryCode = CType(rItem.FindControl("hidSurgery"), HtmlInputHidden).Value
@@ -69,7 +68,6 @@ Partial Public Class PAssessment_Assessment
                         ' If the scheme has no row or prices the surgery at zero, the rate without
                         ' a scheme is used instead.
                         If dtTemp.Rows.Count <= 0 OrElse dtTemp.Rows(0)("AMT") = 0 Then
-                            dtTemp = Nothing
                             dtTemp = PAssessmentBll.GetSurgeryAmt(SurgeryCode.Trim(), hidRooCatCode.Value.Trim(), "", Session("HoCode"))
                         End If
                     Else
@@ -136,8 +134,6 @@ Partial Public Class PAssessment_Assessment
                     TotalAnesthesiaAmount += AnesthesiaAmount
 
 
-                    ThatreAmount = 0
-
                     ' The scheme code is passed even when it is empty.
                     ThatreAmount = PAssessmentBll.GetThatreAmount(CType(rItem.FindControl("hidSurgery"), HtmlInputHidden).Value.Trim(), hidRooCatCode.Value.Trim(), hidSchemeCode.Value.Trim())
 
@@ -147,12 +143,11 @@ Partial Public Class PAssessment_Assessment
 
                     dRow("BalenceAmount") = dtTemp.Rows(0)("AMT")
                     ' Sum of the base surgery amounts (AMT), shown in lblSurgeryCharge.
-                    Total_ICU_Charge += dtTemp.Rows(0)("AMT")
+                    Total_Surgery_Charge += dtTemp.Rows(0)("AMT")
                     dRow("SurRmCode") = SurRMcode.Trim()
                     ' Row total is anaesthesia plus surgery plus theatre, e.g. 1500 + 20000 + 3500
                     ' = 25000.
-                    TotalAmount_ = (AnesthesiaAmount + dtTemp.Rows(0)("AMT")) + ThatreAmount
-                    dRow("TotalAmount") = TotalAmount_
+                    dRow("TotalAmount") = (AnesthesiaAmount + dtTemp.Rows(0)("AMT")) + ThatreAmount
 
                     Surgerydt.Rows.Add(dRow)
                     Surgerydt.AcceptChanges()
@@ -173,7 +168,7 @@ Partial Public Class PAssessment_Assessment
                 lblSurgery.InnerText = Format(Val(lblSurgery.InnerText.Trim()), "0.00")
                 Me.LblAnesthesiaAmount.InnerText = Format(Val(TotalAnesthesiaAmount), "0.00")
                 Me.lblThatreCharge.InnerText = Format(Val(Total_Theatre_Charge), "0.00")
-                Me.lblSurgeryCharge.InnerText = Format(Val(Total_ICU_Charge), "0.00")
+                Me.lblSurgeryCharge.InnerText = Format(Val(Total_Surgery_Charge), "0.00")
             Else
                 Me.lblSurgery.InnerText = "0.00"
 
@@ -220,9 +215,9 @@ Partial Public Class PAssessment_Assessment
                 Dim dControl As Control = rptInvestigation.Controls(rptInvestigation.Controls.Count - 1).Controls(0)
                 If CType(dControl.FindControl("hidInvestigation"), HtmlInputHidden).Value <> "" Then
                     Dim img As ImageButton = dControl.FindControl("imgAdd")
-                    Dim eventargs As New CommandEventArgs(img.CommandName, img.CommandArgument)
-                    Dim ee As New RepeaterCommandEventArgs(rptInvestigation.Controls(rptInvestigation.Controls.Count - 1), img, eventargs)
-                    rptInvestigation_ItemCommand(img, ee)
+                    Dim commandArgs As New CommandEventArgs(img.CommandName, img.CommandArgument)
+                    Dim commandEventArgs As New RepeaterCommandEventArgs(rptInvestigation.Controls(rptInvestigation.Controls.Count - 1), img, commandArgs)
+                    rptInvestigation_ItemCommand(img, commandEventArgs)
                 End If
                 dControl = Nothing
             End If

@@ -1,5 +1,5 @@
 Imports Cylaza.Mediware.CAS.Core
-Imports CylaZa.Mediware.CAS.Domain
+Imports Cylaza.Mediware.CAS.Domain
 Imports System.Data
 Imports System
 Imports System.Web.UI
@@ -17,7 +17,6 @@ Partial Class PAssessment_Assessment
     Protected Sub rptRoomDet_ItemCommand(source As Object, e As System.Web.UI.WebControls.RepeaterCommandEventArgs) Handles rptRoomDet.ItemCommand
         Dim dtInfo As New DataTable, drInfo As DataRow
         Dim hidRoomDet As HtmlInputHidden
-        Dim Cnt As Integer = 0
         Dim i As Integer
         Try
 
@@ -139,7 +138,6 @@ Partial Class PAssessment_Assessment
     ''' </summary>
     Function GetRoomDet() As DataTable
         Dim dtRoomDet As New DataTable
-        Dim _objGenFun As New GenFunction
         Dim drRoomDet As DataRow
         Dim i As Integer
         Try
@@ -185,10 +183,8 @@ Partial Class PAssessment_Assessment
     Private Sub SearchPatentStatus(patno As String, Optional ByVal Reason As String = "")
         Dim IpNo As String = ""
 
-        Dim _objGenFun As GenFunction
         Dim _pa As New PAssessmentBLL
-        _objGenFun = New GenFunction
-        Dim sqlstr As String
+        Dim foundIpNo As String
         Try
             ' A reason code locks the list to that single reason and disables it. An unrecognised
             ' code leaves the list as it was, but still disabled.
@@ -226,9 +222,9 @@ Partial Class PAssessment_Assessment
                     Dim _PatBll As New PatientBLL
 
                     patno = _PatBll.PatientNumberConvert(patno.Trim)
-                    sqlstr = _pa.GetPatientIPNo(patno, Session("HoCode"))
-                    If IsDBNull(sqlstr) = False Then
-                        IpNo = sqlstr
+                    foundIpNo = _pa.GetPatientIPNo(patno, Session("HoCode"))
+                    If IsDBNull(foundIpNo) = False Then
+                        IpNo = foundIpNo
                     End If
 
                 End If
@@ -270,10 +266,9 @@ Partial Class PAssessment_Assessment
         Dim _Criteria As New Criteria
         Dim ptGuardian As String = ""
         Dim dtAssmntReqDetails As New DataTable
-        Dim dtCorporate As New DataTable
 
         Dim dtInsurenceSchemes As New DataTable
-        Dim dtinsdta As New InsuranceDto
+        Dim insurance As New InsuranceDto
         Dim dtCurrRoomCat As DataTable
 
         Try
@@ -494,16 +489,16 @@ Partial Class PAssessment_Assessment
                 ' branch above.
                 If _PADTO.INS_SLNO.Trim.Length > 0 Then
 
-                    dtinsdta = _insBll.GetInsurancesByInsSlNo(_PADTO.INS_SLNO.Trim)
-                    txtTPAINs.Value = dtinsdta.TPAName
-                    hidTPACode.Value = dtinsdta.TPAId
+                    insurance = _insBll.GetInsurancesByInsSlNo(_PADTO.INS_SLNO.Trim)
+                    txtTPAINs.Value = insurance.TPAName
+                    hidTPACode.Value = insurance.TPAId
 
-                    txtInsCompany.Value = dtinsdta.InsuranceName
+                    txtInsCompany.Value = insurance.InsuranceName
                     hidInsCode.Value = _PADTO.INS_SLNO.Trim
 
 
-                    txtpolicy.Value = dtinsdta.PolicyName
-                    txtPolicyNo.Value = dtinsdta.PolicyNumber
+                    txtpolicy.Value = insurance.PolicyName
+                    txtPolicyNo.Value = insurance.PolicyNumber
                 End If
 
 
@@ -533,7 +528,6 @@ Partial Class PAssessment_Assessment
                 ' The current room category is shown only when editing a room change.
                 If hidMode.Value = "E" AndAlso dpAssessmentReason1.SelectedValue = "RC" Then
 
-                    dtCurrRoomCat = New DataTable
                     dtCurrRoomCat = _PA.GetCurrentRoomCat(_PADTO.Pt_No)
                     If dtCurrRoomCat.Rows.Count > 0 Then
                         DivprevRoomCat.InnerHtml = "<b>Current Room Category : " & dtCurrRoomCat.Rows(0).Item("currentroom").ToString & "</b>"

@@ -108,11 +108,11 @@ Partial Public Class PAssessment_Assessment
                 Assessmentdto.ASMTDATE = Rdate
             End If
 
-            ' With Flag=New the jump to dwe skips both estimate checks, so a new assessment can be
+            ' With Flag=New the jump to SkipEstimateChecks skips both estimate checks, so a new assessment can be
             ' saved with no estimate or one below the total.
             If Not IsNothing(Request("Flag")) Then
                 If Request("Flag") = "New" Then
-                    GoTo dwe
+                    GoTo SkipEstimateChecks
                 End If
             End If
 
@@ -141,7 +141,7 @@ Partial Public Class PAssessment_Assessment
                 Return False
             End If
 
-dwe:
+SkipEstimateChecks:
 
             ' A blank or non-numeric label gives 0.
             Assessmentdto.AssessmentCode = Val(lblAssessmentNo.InnerText.Trim())
@@ -458,7 +458,6 @@ dwe:
             btnPrint.Visible = True
             btnCalculateAll.Disabled = False
 
-            Dim IsSetcomplete As Boolean = False
 
             ' The query values are URL-encoded, so ids with reserved characters still reach
             ' DoctorAssessment.aspx intact.

@@ -16,7 +16,6 @@ Partial Class PAssessment_Assessment
     Protected Sub rptSurgery_ItemCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.RepeaterCommandEventArgs) Handles rptSurgery.ItemCommand
         Try
             Dim dtSur As New DataTable
-            Dim intCount As Integer = 0
             Dim objGenFun As New GenFunction
             Dim dr As Data.DataRow
             Dim dt As DateTime
@@ -45,7 +44,7 @@ Partial Class PAssessment_Assessment
                             dr("AssSurgeryExptDate") = dt
                         End If
 
-                        If CType(con.FindControl("HidDocName"), HtmlInputHidden).Value.Trim.Length <= 0 Or CType(con.FindControl("HidDocCode"), HtmlInputHidden).Value.Trim.Trim.Length <= 0 Then
+                        If CType(con.FindControl("HidDocName"), HtmlInputHidden).Value.Trim.Length <= 0 Or CType(con.FindControl("HidDocCode"), HtmlInputHidden).Value.Trim.Length <= 0 Then
                             RunScript("ShowError('Warning','Enter surgeon ');")
                             RunScript("$('#rptSurgery_txtDocName').focus();")
                             Exit Sub
@@ -251,7 +250,6 @@ Partial Class PAssessment_Assessment
             _genfun.CheckSession()
             Dim dtInv As New DataTable
             Dim dr As Data.DataRow
-            Dim intCount As Integer = 0
             ViewState("Added") = ""
             Dim hidInv As HtmlInputHidden
             Select Case e.CommandName
@@ -325,7 +323,6 @@ Partial Class PAssessment_Assessment
     End Sub
     Public Function GetInvestigation() As DataTable
         Dim dtInv As New DataTable
-        Dim objGenFun As New GenFunction
         Dim dr As Data.DataRow
         Try
             dtInv.Columns.Add("InvestigationCode")

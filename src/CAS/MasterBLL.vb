@@ -1,5 +1,3 @@
-Imports Cylaza.Mediware.CAS.Domain
-
 Namespace Cylaza.Mediware.CAS.Core
 
     Public Class PatientBLL
@@ -103,14 +101,6 @@ Namespace Cylaza.Mediware.CAS.Core
             Return If(Db.Scalar("SELECT 1 FROM DEATHREGISTER WHERE PT_NO = @p0", ptNo) Is Nothing, "N", "Y")
         End Function
 
-    End Class
-
-    ''' <summary>Created by the page's lookups; it calls none of its members.</summary>
-    Public Class InvestigationBLL
-    End Class
-
-    ''' <summary>Created by the bills-history button; it calls none of its members.</summary>
-    Public Class MenuBLL
     End Class
 
 End Namespace
