@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.Net.Http
 Imports System.Text
 Imports System.Threading
@@ -133,7 +132,7 @@ Public Class BrowserTests
         WaitFor("$('#divMessage').text().indexOf('Data saved successfully') >= 0")
         Assert.StartsWith("T01/", CStr(Js("return $('#lblAssessmentCode').text().trim();")))
         Assert.Equal("TD02", TestData.Scalar("SELECT DO_CODE FROM ADMNREQUEST WHERE PAN_CODE = @p0", CLng(Js("return $('#lblAssessmentNo').text();"))))
-        ' Opened to view after the save: the assessment cannot be changed, its other jobs stay open.
+        ' Opened to view after the save: the assessment cannot be changed, its other actions stay open.
         Assert.Equal(True, Js("return $('#txtEstimatedAmt').prop('disabled');"))
         ClickAndWait("#btnCalculateAll")
         WaitFor("$('#divMessage').text().indexOf('Recalculated successfully') >= 0")

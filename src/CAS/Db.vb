@@ -1,6 +1,5 @@
 Imports System.Configuration
 Imports MySqlConnector
-Imports Cylaza.Mediware.CAS.Domain
 
 Namespace Cylaza.Mediware.CAS.Core
 

@@ -1,5 +1,4 @@
 Imports MySqlConnector
-Imports Cylaza.Mediware.CAS.Domain
 
 Namespace Cylaza.Mediware.CAS.Core
 
