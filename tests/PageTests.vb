@@ -1,7 +1,7 @@
 Imports Xunit
 
-''' <summary>Each job of the page, through the running site as a browser drives it.</summary>
-Public Class JobTests
+''' <summary>Each action of the page, through the running site as a browser drives it.</summary>
+Public Class PageTests
 
     Private Shared Function Fields(ByVal ParamArray pairs() As String) As Dictionary(Of String, String)
         Dim result As New Dictionary(Of String, String)

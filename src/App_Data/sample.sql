@@ -1,4 +1,4 @@
--- A small sample data set: one hospital and enough masters and patients to try every job.
+-- A small sample data set: one hospital and enough masters and patients to try every part of the page.
 SET sql_mode = '';
 INSERT INTO HOSPITAL VALUES ('H01', 'City General Hospital', 2, '../Billing/PatientBillsHistory.aspx');
 INSERT INTO PATIENTTYPE VALUES ('GEN', 'General'), ('CORP', 'Corporate'), ('INS', 'Insured');
